@@ -482,6 +482,70 @@ Partial Public Class BackUpDialog
 			button1.Enabled = True
 	End Function
 
+    ''' <summary>
+    ''' Reads each "*-ValleDor-*.xml" that ExportTiles or Advanced_Export wrote in the folder that label7
+    ''' names, with its images in "Tile Images", and creates each tile through MainForm with BackupFunc
+    ''' "Import". A tile that cannot be made is skipped; the list is read again once at the end.
+    ''' </summary>
+    Function ImportTiles()
+        Dim FolderDir As String = label7.Text.Replace("Import tiles from: ", "")
+        Dim Files As String() = Directory.GetFiles(FolderDir, "*-ValleDor-*.xml")
+        Dim Cartella As String = MainForm.UserTileFolder
+        Try
+            progressBar1.Maximum = Files.Length
+        Catch
+        End Try
+        For Each Dati As String In Files
+            Try
+                Dim Xml As String = File.ReadAllText(Dati)
+                Dim Leggi = Function(Tag As String) As String
+                                Dim Inizio As Integer = Xml.IndexOf("<" & Tag & ">")
+                                If Inizio < 0 Then Return ""
+                                Inizio += Tag.Length + 2
+                                Return Xml.Substring(Inizio, Xml.IndexOf("</" & Tag & ">", Inizio) - Inizio)
+                            End Function
+                Dim Immagine = Function(Tag As String) As String
+                                   Dim Percorso As String = Path.Combine(FolderDir, "Tile Images", Leggi(Tag))
+                                   Return If(Leggi(Tag) <> "" AndAlso File.Exists(Percorso), Percorso, "")
+                               End Function
+                MainForm.NuovaTIleClean()
+                MainForm.textBox2.Text = Leggi("Tile Name")
+                MainForm.textBox3.Text = Leggi("Program Path")
+                MainForm.textBox6.Text = Leggi("Program Arguments")
+                MainForm.textBox4.Text = Immagine("Tile Square Image")
+                MainForm.textBox5.Text = Immagine("Tile Small Image")
+                MainForm.textBox7.Text = Immagine("Tile Tiny Image")
+                MainForm.textBox8.Text = Immagine("Tile Wide Image")
+                MainForm.textBox9.Text = Immagine("Tile Large Image")
+                MainForm.label9.Text = Leggi("Tile Color")
+                MainForm.label14.Text = Leggi("Tile Text Color")
+                MainForm.checkBox1.Checked = Leggi("Show Tile Name") <> "Yes"
+                MainForm.checkBox2.Checked = Leggi("Run as administrator") = "Yes"
+                MainForm.checkBox3.Checked = Leggi("Single Instance") = "Yes"
+                MainForm.checkBox4.Checked = Leggi("Back to Start") = "Yes"
+                MainForm.checkBox5.Checked = Leggi("Hide program") = "Yes"
+                MainForm.UserTileFolder = If(Leggi("All Users") = "Yes", "allusers", "currentuser")
+                MainForm.TileSize = Math.Max(0, Array.IndexOf({"Square", "Wide", "Large", "Tiny"}, Leggi("Pinned Size")))
+                ' Button1Click sets "continua" when it is done with this tile, made or skipped.
+                MainForm.BackupFunc = "Import"
+                MainForm.Button1Click(Me, EventArgs.Empty)
+            Catch
+            End Try
+            Application.DoEvents()
+            Try
+                progressBar1.Value = progressBar1.Value + 1
+            Catch
+            End Try
+        Next
+        MainForm.UserTileFolder = Cartella
+        MainForm.panel1.Visible = True
+        MainForm.ManageTileList()
+        MainForm.NuovaTIleClean()
+        label7.Text = "Your tiles have been imported"
+        button1.Text = "Done"
+        button1.Enabled = True
+    End Function
+
     Function RemoveTIles
         Try
             ' Three steps: worker started, worker finished, done.

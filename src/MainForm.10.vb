@@ -5,7 +5,6 @@ Imports System.Security.Principal
 Partial Public Class MainForm
 	Inherits System.Windows.Forms.Form
 
-	Private Declare Auto Function LoadString Lib "user32.dll" (ByVal hInstance As IntPtr, ByVal uID As Integer, ByVal lpBuffer As String, ByVal nBufferMax As Integer) As Integer
 Public Sub CreateTaskBarAppClick(sender As Object, e As EventArgs)
 	If WindowsAppList.SelectedItem <> "" Then
 		Try

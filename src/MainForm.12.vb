@@ -5,7 +5,6 @@ Imports Microsoft.Win32
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Declare Auto Function LoadString Lib "user32.dll" (ByVal hInstance As IntPtr, ByVal uID As Integer, ByVal lpBuffer As String, ByVal nBufferMax As Integer) As Integer
 
 
     ''' <summary>
@@ -23,10 +22,10 @@ Partial Public Class MainForm
         Dim fi5() As System.IO.FileInfo
         Dim dirInfo3 As Object
         Dim fi2() As System.IO.FileInfo
-        Dim progamdrive As String = Environment.GetFolderPath(System.Environment.SpecialFolder.ProgramFiles)
-        ' Keeps only the drive letter of Program Files, so "C:\Program Files" gives "C", which is
-        ' used to build the ProgramData paths.
-        progamdrive = progamdrive.Substring(0, 1)
+        Dim progamdrive As String = Environment.GetEnvironmentVariable("SystemDrive")
+        ' Keeps the system drive without its colon, so "C:" gives "C", which is used to build the
+        ' ProgramData paths.
+        progamdrive = progamdrive.Substring(0, progamdrive.Length - 1)
 
         ' Each scan has its own Try. A folder that cannot be read leaves its array Nothing, and
         ' the matching loop below then throws on Length and is skipped whole.
@@ -68,7 +67,7 @@ Partial Public Class MainForm
                 ' other shortcuts in the folder stay.
                 If fi2(i).ToString.Contains("- ValleDor") Or fi2(i).ToString.Contains(" (ValleDor)") Then
                     Try
-                        System.IO.File.Delete(PelleraStartMenu & fi2(i).ToString())
+                        System.IO.File.Delete(PelleraStartMenu & fi2(i).Name)
                     Catch
                     End Try
                 End If
@@ -83,7 +82,7 @@ Partial Public Class MainForm
 
                 If fi(i).ToString.Contains("- ValleDor") Or fi(i).ToString.Contains(" (ValleDor)") Then
                     Try
-                        System.IO.File.Delete(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Windows\Start Menu\Programs\" & fi(i).ToString)
+                        System.IO.File.Delete(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Windows\Start Menu\Programs\" & fi(i).Name)
                     Catch
                     End Try
                 End If
@@ -98,7 +97,7 @@ Partial Public Class MainForm
 
                 If fi22(i).ToString.Contains("- ValleDor") Or fi22(i).ToString.Contains(" (ValleDor)") Then
                     Try
-                        System.IO.File.Delete(progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\" & fi22(i).ToString)
+                        System.IO.File.Delete(progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\" & fi22(i).Name)
                     Catch
                     End Try
                 End If
@@ -335,7 +334,7 @@ Partial Public Class MainForm
             g.DrawImage(bmp, 0, 0, Size - 1, Size - 1)
             bmp = icn
             ' The file is written in BMP format although it carries the .ico extension.
-            bmp.Save(ValleDorPath & "\Icons\" & NomeApp & "-" & Size & ".ico", System.Drawing.Imaging.ImageFormat.Bmp)
+            bmp.Save((ValleDorPath & "\Icons\" & NomeApp & "-" & Size & ".ico").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
             System.Windows.Forms.Application.DoEvents()
 
             ' The returned path has no separator before "Icons", so it names the saved file only
@@ -365,9 +364,9 @@ Partial Public Class MainForm
                     ' Takes the first file with the same extension whose name contains the short
                     ' name, ignoring case. For "logo.png", a sibling "Logo.scale-100.png" may win,
                     ' depending on the order GetFiles returns.
-                    If fi(i).ToString.ToLower.Contains(shortname.ToLower) Then
+                    If fi(i).Name.ToLower.Contains(shortname.ToLower) Then
                         If current = "no" Then
-                            current = dirname & "\" & fi(i).ToString
+                            current = dirname & "\" & fi(i).Name
                         End If
                     End If
 
@@ -383,13 +382,13 @@ Partial Public Class MainForm
 
             Else
             Dim bmp As System.Drawing.Bitmap
-            bmp = New System.Drawing.Bitmap(current)
+            bmp = New System.Drawing.Bitmap(current.Replace("\", "/"))
             Dim icn As New System.Drawing.Bitmap(Size, Size)
             Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(icn)
             g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
             g.DrawImage(bmp, 0, 0, Size - 1, Size - 1)
             bmp = icn
-            bmp.Save(ValleDorPath & "\Icons\" & NomeApp & "-" & Size & ".ico", System.Drawing.Imaging.ImageFormat.Bmp)
+            bmp.Save((ValleDorPath & "\Icons\" & NomeApp & "-" & Size & ".ico").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
             System.Windows.Forms.Application.DoEvents()
             Return ValleDorPath & "Icons\" & NomeApp & "-" & Size & ".ico"
             End If
@@ -435,8 +434,8 @@ Partial Public Class MainForm
 
         Try
 
-            Dim progamdrive As String = Environment.GetFolderPath(System.Environment.SpecialFolder.ProgramFiles)
-            progamdrive = progamdrive.Substring(0, 1)
+            Dim progamdrive As String = Environment.GetEnvironmentVariable("SystemDrive")
+            progamdrive = progamdrive.Substring(0, progamdrive.Length - 1)
 
             AutoRefresh.Enabled = True
 

@@ -374,10 +374,10 @@ Partial Public Class MainForm
                     File.Write(Debug)
                     File.Close()
                     Dim drive As String
-                    ' The drive letter of Program Files is used as the drive of the Windows
-                    ' folder. Only the first character is kept, so "C:\Program Files" gives "C".
-                    drive = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-                    drive = drive.Substring(0, 1)
+                    ' The system drive is used as the drive of the Windows folder, without its
+                    ' colon, so "C:" gives "C".
+                    drive = Environment.GetEnvironmentVariable("SystemDrive")
+                    drive = drive.Substring(0, drive.Length - 1)
                     ' This runs only after the report has been written and closed, because cmd
                     ' appends the installed-update list with >> under the "List of KB Updates"
                     ' heading that GeneraDebug ends with. Shell does not wait, so the message

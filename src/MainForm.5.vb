@@ -17,8 +17,8 @@ Partial Public Class MainForm
                     NuovoFile2.Write(DebugContent)
                     NuovoFile2.Close()
 
-                    Dim DriveProgramFiles As String = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-                    DriveProgramFiles = DriveProgramFiles.Substring(0, 1)
+                    Dim DriveProgramFiles As String = Environment.GetEnvironmentVariable("SystemDrive")
+                    DriveProgramFiles = DriveProgramFiles.Substring(0, DriveProgramFiles.Length - 1)
                     Shell(DriveProgramFiles & ":\windows\system32\cmd.exe /c wmic qfe get >> " & System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\ValleDor_Debug.txt", AppWinStyle.Hide)
 
                     MessageBox.Show("File ValleDor_Debug.txt has been created on your desktop", "ValleDor", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -203,8 +203,8 @@ Partial Public Class MainForm
 
     End Function
     Sub MainFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
-        ValleDorPath = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-        ValleDorPath = ValleDorPath.Substring(0, 1)
+        ValleDorPath = Environment.GetEnvironmentVariable("SystemDrive")
+        ValleDorPath = ValleDorPath.Substring(0, ValleDorPath.Length - 1)
         ValleDorPath = ValleDorPath & ":\Program Files\ValleDor\"
 
         PelleraStartMenu = System.Environment.GetEnvironmentVariable("LocalAppData")

@@ -92,7 +92,7 @@ Partial Public Class MainForm
                     TempIndex = TempIndex + 1
                     TempName = "Associated Icon_Temp" & TempIndex & ".png"
                 Loop
-                pictureBox19.BackgroundImage.Save(ValleDorPath & "Temp\" & TempName, System.Drawing.Imaging.ImageFormat.Png)
+                pictureBox19.BackgroundImage.Save((ValleDorPath & "Temp\" & TempName).Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                 ' From here on, textBox4 holds a real file path, so the checks and image code
                 ' below treat it like a chosen file.
                 textBox4.Text = ValleDorPath & "Temp\" & TempName
@@ -129,7 +129,7 @@ Partial Public Class MainForm
                     TempIndexSmall = TempIndexSmall + 1
                     TempNameSmall = "Associated Icon Small_Temp" & TempIndexSmall & ".png"
                 Loop
-                pictureBox20.BackgroundImage.Save(ValleDorPath & "Temp\" & TempNameSmall, System.Drawing.Imaging.ImageFormat.Png)
+                pictureBox20.BackgroundImage.Save((ValleDorPath & "Temp\" & TempNameSmall).Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                 textBox5.Text = ValleDorPath & "Temp\" & TempNameSmall
             End If
             If Not textBox5.Text.Contains("ValleDor: ") Then
@@ -464,10 +464,10 @@ Partial Public Class MainForm
                 Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                 Dim TileContentImage = New Bitmap(_assemblyafile)
                 If OsVersion = "Windows 8" Then
-                    TileContentImage.Save(ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png", System.Drawing.Imaging.ImageFormat.Png)
+                    TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                 End If
                 If OsVersion = "Windows 8.1" Then
-                    TileContentImage.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png", System.Drawing.Imaging.ImageFormat.Png)
+                    TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                 End If
             Else
                 Try
@@ -476,7 +476,7 @@ Partial Public Class MainForm
                     myFileInfo = New System.IO.FileInfo(textBox4.Text)
                     myFileSize = myFileInfo.Length
 
-                    Dim MyOriginalImage = New Bitmap(textBox4.Text)
+                    Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
 
                     Dim newHeight As Int32 = 120
                     Dim newWidth = 120
@@ -494,14 +494,14 @@ Partial Public Class MainForm
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
                             IO.File.Copy(textBox4.Text, ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png")
                         Else
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                     End If
                     If OsVersion = "Windows 8.1" Then
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
                             IO.File.Copy(textBox4.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png")
                         Else
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                     End If
                     imageFileThumb.Dispose()
@@ -521,15 +521,15 @@ Partial Public Class MainForm
                     Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                     Dim TileContentImage = New Bitmap(_assemblyafile)
                     If OsVersion = "Windows 8" Then
-                        TileContentImage.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png", System.Drawing.Imaging.ImageFormat.Png)
-                        TileContentImage.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png", System.Drawing.Imaging.ImageFormat.Png)
+                        TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                        TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                         Try
                             CreateTileIcon(textBox5, EvnoZaID)
                         Catch
                         End Try
                     End If
                     If OsVersion = "Windows 8.1" Then
-                        TileContentImage.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png", System.Drawing.Imaging.ImageFormat.Png)
+                        TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                         Try
                             CreateTileIcon(textBox5, EvnoZaID)
                         Catch
@@ -538,7 +538,7 @@ Partial Public Class MainForm
                 Else
                     Try
 
-                        Dim MyOriginalImage = New Bitmap(textBox5.Text)
+                        Dim MyOriginalImage = New Bitmap(textBox5.Text.Replace("\", "/"))
                         Dim newHeight As Int32 = 30
                         Dim newWidth = 30
                         Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -547,15 +547,15 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         MyOriginalImage.Dispose()
                         If OsVersion = "Windows 8" Then
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png", system.drawing.imaging.imageformat.png)
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
                                 CreateTileIcon(textBox5, EvnoZaID)
                             Catch
                             End Try
                         End If
                         If OsVersion = "Windows 8.1" Then
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
                                 CreateTileIcon(textBox5, EvnoZaID)
                             Catch
@@ -586,15 +586,15 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         TileContentImage.Dispose()
                         If OsVersion = "Windows 8" Then
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png", system.drawing.imaging.imageformat.png)
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
                                 CreateTileIcon(textBox4, EvnoZaID)
                             Catch
                             End Try
                         End If
                         If OsVersion = "Windows 8.1" Then
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
                                 CreateTileIcon(textBox4, EvnoZaID)
                             Catch
@@ -602,7 +602,7 @@ Partial Public Class MainForm
                         End If
                         imageFileThumb.Dispose()
                     Else
-                        Dim MyOriginalImage = New Bitmap(textBox4.Text)
+                        Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
                         Dim newHeight As Int32 = 30
                         Dim newWidth = 30
                         Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -611,15 +611,15 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         MyOriginalImage.Dispose()
                         If OsVersion = "Windows 8" Then
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png", system.drawing.imaging.imageformat.png)
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
                                 CreateTileIcon(textBox4, EvnoZaID)
                             Catch
                             End Try
                         End If
                         If OsVersion = "Windows 8.1" Then
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
                                 CreateTileIcon(textBox4, EvnoZaID)
                             Catch
@@ -644,7 +644,7 @@ Partial Public Class MainForm
                         myFileInfo = New System.IO.FileInfo(textBox7.Text)
                         myFileSize = myFileInfo.Length
 
-                        Dim MyOriginalImage = New Bitmap(textBox7.Text)
+                        Dim MyOriginalImage = New Bitmap(textBox7.Text.Replace("\", "/"))
                         Dim newHeight As Int32 = 57
                         Dim newWidth = 57
                         Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -655,7 +655,7 @@ Partial Public Class MainForm
                         If myFileSize < 204800 Then
                             IO.File.Copy(textBox7.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png")
                         Else
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                         imageFileThumb.Dispose()
                     Catch
@@ -678,10 +678,10 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(TileContentImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, TileContentImage.Width, TileContentImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             TileContentImage.Dispose()
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         Else
-                            Dim MyOriginalImage = New Bitmap(textBox4.Text)
+                            Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
                             Dim newHeight As Int32 = 57
                             Dim newWidth = 57
                             Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -689,7 +689,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(MyOriginalImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, MyOriginalImage.Width, MyOriginalImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             MyOriginalImage.Dispose()
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         End If
 
@@ -709,7 +709,7 @@ Partial Public Class MainForm
                         myFileInfo = New System.IO.FileInfo(textBox8.Text)
                         myFileSize = myFileInfo.Length
 
-                        Dim MyOriginalImage = New Bitmap(textBox8.Text)
+                        Dim MyOriginalImage = New Bitmap(textBox8.Text.Replace("\", "/"))
                         Dim newHeight As Int32 = 120
                         Dim newWidth = 248
                         Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -721,7 +721,7 @@ Partial Public Class MainForm
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
                             IO.File.Copy(textBox8.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png")
                         Else
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                         imageFileThumb.Dispose()
                     Catch
@@ -747,10 +747,10 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(TileContentImage, New Rectangle(64, 0, 120, 120), New Rectangle(0, 0, TileContentImage.Width, TileContentImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             TileContentImage.Dispose()
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         Else
-                            Dim MyOriginalImage = New Bitmap(textBox4.Text)
+                            Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
                             Dim newHeight As Int32 = 120
                             Dim newWidth = 248
                             Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -759,7 +759,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(MyOriginalImage, New Rectangle(64, 0, 120, 120), New Rectangle(0, 0, MyOriginalImage.Width, MyOriginalImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             MyOriginalImage.Dispose()
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         End If
 
@@ -779,7 +779,7 @@ Partial Public Class MainForm
                         Dim myFileSize As Long 'FileSize
                         myFileInfo = New System.IO.FileInfo(textBox9.Text)
                         myFileSize = myFileInfo.Length
-                        Dim MyOriginalImage = New Bitmap(textBox9.Text)
+                        Dim MyOriginalImage = New Bitmap(textBox9.Text.Replace("\", "/"))
                         Dim newHeight As Int32 = 248
                         Dim newWidth = 248
                         Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -791,7 +791,7 @@ Partial Public Class MainForm
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
                             IO.File.Copy(textBox9.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png")
                         Else
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                         imageFileThumb.Dispose()
                     Catch
@@ -815,10 +815,10 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(TileContentImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, TileContentImage.Width, TileContentImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             TileContentImage.Dispose()
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         Else
-                            Dim MyOriginalImage = New Bitmap(textBox4.Text)
+                            Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
                             Dim newHeight As Int32 = 248
                             Dim newWidth = 248
                             Dim imageFileThumb = New Bitmap(newWidth, newHeight)
@@ -827,7 +827,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(MyOriginalImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, MyOriginalImage.Width, MyOriginalImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             MyOriginalImage.Dispose()
-                            imageFileThumb.Save(ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png", system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         End If
 
@@ -849,10 +849,10 @@ Partial Public Class MainForm
             Next
 
             If UserTileFolder = "allusers" Then
-                ' The drive letter is the first character of the Program Files path: "C:\Program
-                ' Files" gives "C", so the shortcut goes to C:\ProgramData\…\Start Menu.
-                Dim ProgramDriveLetter As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-                ProgramDriveLetter = ProgramDriveLetter.Substring(0, 1)
+                ' The system drive without its colon: "C:" gives "C", so the shortcut goes to
+                ' C:\ProgramData\…\Start Menu.
+                Dim ProgramDriveLetter As String = Environment.GetEnvironmentVariable("SystemDrive")
+                ProgramDriveLetter = ProgramDriveLetter.Substring(0, ProgramDriveLetter.Length - 1)
 
                 ' When editing, the old tile is removed and the cache waited on before the new
                 ' shortcut is written. The entry is read from TileListTemp at TileList's selected

@@ -58,10 +58,10 @@ Public Sub SpecialItemsListSelectedValueChanged(ByVal sender As Object, ByVal e 
 			textBox6.Text = parts(2)
 			If parts(1).contains("OBLYAPPLAUNCHER") Then
 				Dim ProgramDrive As String
-				ProgramDrive = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-				' Only the drive letter is kept, so the path always ends in "\Program
+				ProgramDrive = Environment.GetEnvironmentVariable("SystemDrive")
+				' The system drive without its colon, so the path always ends in "\Program
 				' Files\ValleDor" whichever folder ProgramFiles resolves to.
-				ProgramDrive = ProgramDrive.Substring(0, 1)
+				ProgramDrive = ProgramDrive.Substring(0, ProgramDrive.Length - 1)
 				textBox3.Text = ProgramDrive & ":\Program Files\ValleDor\WinAppsDefault.vbs"
 				textBox6.Text = "shell:AppsFolder\" & parts(2)
 			End If
@@ -70,8 +70,8 @@ Public Sub SpecialItemsListSelectedValueChanged(ByVal sender As Object, ByVal e 
 			End If
 			If parts(0) = "Web Browser" Then
 				Dim ProgramDrive As String
-				ProgramDrive = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-				ProgramDrive = ProgramDrive.Substring(0, 1)
+				ProgramDrive = Environment.GetEnvironmentVariable("SystemDrive")
+				ProgramDrive = ProgramDrive.Substring(0, ProgramDrive.Length - 1)
 				textBox3.Text = ProgramDrive & ":\Program Files\ValleDor\ValleDor App Launcher.exe"
 				textBox6.Text = parts(2)
 			End If

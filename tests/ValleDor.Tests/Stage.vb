@@ -1,0 +1,95 @@
+' Runs the program's own MainForm (its default instance, as the program and BackUpDialog use it) on
+' the Windows stand-in that tests/run.sh lays out, and answers its message boxes and menus.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Module Stage
+
+    Public ReadOnly Drive As String = Environment.GetEnvironmentVariable("SystemDrive")
+    Public ReadOnly ValleDorFolder As String = Drive & "/Program Files/ValleDor/"
+    Public ReadOnly TileShortcuts As String = Environment.GetEnvironmentVariable("LocalAppData") & "/Microsoft/Windows/Application Shortcuts/ValleDor/"
+    Public ReadOnly Desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+
+    ''' <summary>The texts of the messages that were answered, in order.</summary>
+    Public Messages As New List(Of String)
+    Private Replies As New Queue(Of String)
+    Private WithEvents Clicker As New Timer With {.Interval = 20}
+
+    ''' <summary>
+    ''' A clean stand-in: no tiles, no settings, Windows 8.1 (or the given build).
+    ''' </summary>
+    Sub Reset(Optional ByVal Build As String = "9600")
+        CommandLine()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        For Each d As String In {ValleDorFolder, TileShortcuts, Desktop, Drive & "/ProgramData/Microsoft/Windows/Start Menu/",
+                                 Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Microsoft"}
+            If Directory.Exists(d) Then Directory.Delete(d, True)
+            Directory.CreateDirectory(d)
+        Next
+        Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows NT\CurrentVersion", "CurrentBuildNumber", Build)
+        Messages.Clear()
+        Replies.Clear()
+    End Sub
+
+    ''' <summary>Shows the main window as the program starts it, and waits until its lists are read.</summary>
+    Function Start() As ValleDor.MainForm
+        Dim f As ValleDor.MainForm = ValleDor.My.MyProject.Forms.MainForm
+        f.Show()
+        Pump(Function() f.IsDisposed OrElse (Not f.panel1.Visible And Not Part(f, "Fade").Enabled), 20000)
+        Return f
+    End Function
+
+    '''<summary>The arguments that the program reads from My.Application, as if it were started with them.</summary>
+    Sub CommandLine(ParamArray Args As String())
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .SetValue(ValleDor.My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)(Args))
+    End Sub
+
+    '''<summary>A control or value that MainForm keeps private.</summary>
+    Function Part(ByVal f As Object, ByVal Name As String) As Object
+        Return f.GetType().GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+    End Function
+
+    Sub Pump(ByVal Done As Func(Of Boolean), Optional ByVal Milliseconds As Integer = 5000)
+        Dim Clock As Stopwatch = Stopwatch.StartNew()
+        Do Until Done() OrElse Clock.ElapsedMilliseconds > Milliseconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Queues the buttons (or menu entries) to click, one for each message box or menu that opens.
+    ''' </summary>
+    Sub Reply(ParamArray Buttons As String())
+        For Each b As String In Buttons
+            Replies.Enqueue(b)
+        Next
+        Clicker.Start()
+    End Sub
+
+    Private Sub ClickerTick(sender As Object, e As EventArgs) Handles Clicker.Tick
+        If Replies.Count = 0 Then Clicker.Stop() : Exit Sub
+        Dim Menu As ContextMenuStrip = ValleDor.My.MyProject.Forms.MainForm.PelleraMenu
+        If Menu IsNot Nothing AndAlso Menu.Visible Then
+            Dim Item As ToolStripItem = Menu.Items.Cast(Of ToolStripItem).FirstOrDefault(Function(i) i.Text = Replies.Peek())
+            If Item IsNot Nothing Then
+                Replies.Dequeue()
+                Item.PerformClick()
+                Menu.Close()
+                Exit Sub
+            End If
+        End If
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim Button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = Replies.Peek() And f.Modal)
+            If Button IsNot Nothing Then
+                Messages.Add(String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text)))
+                Replies.Dequeue()
+                Button.PerformClick()
+                Exit Sub
+            End If
+        Next
+    End Sub
+
+End Module
