@@ -84,7 +84,9 @@ Module Stage
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             Dim Button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = Replies.Peek() And f.Modal)
             If Button IsNot Nothing Then
-                Messages.Add(String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text)))
+                ' Mono's own message box draws its text itself.
+                Dim Text As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Messages.Add(If(Text IsNot Nothing, Text.GetValue(f), String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))))
                 Replies.Dequeue()
                 Button.PerformClick()
                 Exit Sub
