@@ -427,7 +427,9 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Enables the refresh timer and watches the per-user Start Menu, the all-users Start Menu and
-    ''' PelleraStartMenu for .lnk changes. It returns False if any setup step throws, while the timer
+    ''' PelleraStartMenu for .lnk changes.
+    ''' The folders are given with forward slashes, which Windows takes as well: Mono's watcher raises
+    ''' no events for a path written with backslashes. It returns False if any setup step throws, while the timer
     ''' and any watcher already enabled keep running.
     ''' </summary>
     Public Function AutoRefresManager() As Boolean
@@ -441,7 +443,7 @@ Partial Public Class MainForm
 
             'Startmenu Watcher Setup
             watchfolder = New FileSystemWatcher()
-            watchfolder.Path = Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Windows\Start Menu\"
+            watchfolder.Path = (Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Windows\Start Menu\").Replace("\", "/")
             watchfolder.IncludeSubdirectories = True
             watchfolder.Filter = "*.lnk"
             watchfolder.NotifyFilter = NotifyFilters.DirectoryName
@@ -455,7 +457,7 @@ Partial Public Class MainForm
 
             'Startmenu Watcher Setup 2
             watchfolder2 = New FileSystemWatcher()
-            watchfolder2.Path = progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\"
+            watchfolder2.Path = (progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\").Replace("\", "/")
             watchfolder2.IncludeSubdirectories = True
             watchfolder2.Filter = "*.lnk"
             watchfolder2.NotifyFilter = NotifyFilters.DirectoryName
@@ -473,7 +475,7 @@ Partial Public Class MainForm
             watchfolder3 = New FileSystemWatcher()
             ' PelleraStartMenu must name an existing folder, otherwise the setter throws and the
             ' method returns False.
-            watchfolder3.Path = PelleraStartMenu
+            watchfolder3.Path = PelleraStartMenu.Replace("\", "/")
             watchfolder3.IncludeSubdirectories = True
             watchfolder3.Filter = "*.lnk"
             watchfolder3.NotifyFilter = NotifyFilters.DirectoryName

@@ -24,7 +24,7 @@ Public Class CreateTests
         f.label9.Text = "#12AB34"
         f.label14.Text = "#000000"
         f.checkBox3.Checked = True
-        Reply(Size)
+        If f.OsVersion = "Windows 8.1" Then Reply(Size)
         f.button1.PerformClick()
     End Sub
 

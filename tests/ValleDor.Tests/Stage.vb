@@ -23,7 +23,7 @@ Module Stage
             f.Dispose()
         Next
         For Each d As String In {ValleDorFolder, TileShortcuts, Desktop, Drive & "/ProgramData/Microsoft/Windows/Start Menu/",
-                                 Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Microsoft"}
+                                 Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Microsoft/Windows/Start Menu/Programs"}
             If Directory.Exists(d) Then Directory.Delete(d, True)
             Directory.CreateDirectory(d)
         Next
