@@ -563,10 +563,12 @@ Partial Public Class MainForm
             End Try
         Next
 
-        ' The quick list comes with the form; the default browser is added once.
+        ' The quick list comes with the form; the default browser and the sleep of the power
+        ' options are added once.
         If Not SpecialItemsList.Items.Contains("Web Browser") Then
-            SpecialItemsList.Items.Add("Web Browser")
+            SpecialItemsList.Items.AddRange({"Web Browser", "Power - Sleep (Admin Only)"})
             SpecialItemsListTemp.Items.Add("Web Browser" & Sep & "WEBBROWSER" & Sep & "shell:AppsFolder\Microsoft.InternetExplorer.Default" & Sep & "#2D8AEF" & Sep & "WebBrowser" & Sep & "#FFFFFF")
+            SpecialItemsListTemp.Items.Add("Sleep" & Sep & "Special:Sleep" & Sep & "" & Sep & "#4C09A6" & Sep & "Sleep" & Sep & "#FFFFFF")
         End If
 
         ' Windows 8.1 lists the installed Store packages in the user's classes, each with the folder
