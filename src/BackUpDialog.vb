@@ -372,6 +372,8 @@ Partial Public Class BackUpDialog
 		
 		Try
 		progressBar1.Maximum = MainForm.TileListTemp.Items.Count
+		' A failed Advanced_Export has already moved the bar.
+		progressBar1.Value = 0
 		Catch
 		End Try   
 		

@@ -217,7 +217,7 @@ Partial Public Class MainForm
                         Try
                             Dim Wsh As Object
                             Wsh = CreateObject("WScript.Shell")
-                            Dim shortcut As Object = Wsh.CreateShortcut(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar\" & fi42(dl).ToString())
+                            Dim shortcut As Object = Wsh.CreateShortcut(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar\" & fi42(dl).Name)
                             ' The pinned shortcut is rewritten to point at this program in a
                             ' normal window (style 1) before the shell verb runs on it. It is
                             ' deleted once the verb loop ends.
@@ -229,7 +229,7 @@ Partial Public Class MainForm
 
                         objshell = CreateObject("Shell.Application")
                         objfolder = objshell.Namespace(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar\")
-                        objfolderitem = objfolder.ParseName(fi42(dl).ToString())
+                        objfolderitem = objfolder.ParseName(fi42(dl).Name)
                         colverbs = objfolderitem.Verbs
                         For Each verb As Object In colverbs
                             ' Every verb whose name contains the text is invoked, not just the
@@ -247,7 +247,7 @@ Partial Public Class MainForm
                         Try
                             Dim Wsh As Object
                             Wsh = CreateObject("WScript.Shell")
-                            Dim shortcut As Object = Wsh.CreateShortcut(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar\" & fi42(dl).ToString())
+                            Dim shortcut As Object = Wsh.CreateShortcut(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar\" & fi42(dl).Name)
                             shortcut.TargetPath = Process.GetCurrentProcess().MainModule.FileName
                             shortcut.WindowStyle = 1
                             shortcut.Save()
@@ -255,7 +255,7 @@ Partial Public Class MainForm
                         End Try
                         objshell2 = CreateObject("Shell.Application")
                         objfolder = objshell2.Namespace(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar\")
-                        objfolderitem = objfolder.ParseName(fi42(dl).ToString())
+                        objfolderitem = objfolder.ParseName(fi42(dl).Name)
                         colverbs = objfolderitem.Verbs
                         For Each verb As Object In colverbs
                             If verb.name.ToString.Contains(nick) Then verb.Doit

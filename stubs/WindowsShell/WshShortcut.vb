@@ -46,6 +46,8 @@ Public Class WshShortcut
         Dim iconPath As String = "", iconIndex As Integer = 0
         SplitIcon(If(IconLocation, ""), iconPath, iconIndex)
         Dim target As String = If(TargetPath, "")
+        ' The shell stores a canonical path: doubled backslashes after a leading "\\" become one.
+        If target.Length > 2 Then target = target.Substring(0, 2) & Text.RegularExpressions.Regex.Replace(target.Substring(2), "\\{2,}", "\")
 
         Dim flags As Integer = IsUnicode
         If target <> "" Then flags = flags Or HasLinkInfo

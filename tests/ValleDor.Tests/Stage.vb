@@ -76,8 +76,11 @@ Module Stage
             Dim Item As ToolStripItem = Menu.Items.Cast(Of ToolStripItem).FirstOrDefault(Function(i) i.Text = Replies.Peek())
             If Item IsNot Nothing Then
                 Replies.Dequeue()
-                Item.PerformClick()
-                Menu.Close()
+                ' Clicked after this tick, so that a dialog it opens gets its own ticks.
+                Menu.BeginInvoke(New MethodInvoker(Sub()
+                                                       Item.PerformClick()
+                                                       Menu.Close()
+                                                   End Sub))
                 Exit Sub
             End If
         End If
@@ -88,7 +91,7 @@ Module Stage
                 Dim Text As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(Text IsNot Nothing, Text.GetValue(f), String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))))
                 Replies.Dequeue()
-                Button.PerformClick()
+                f.BeginInvoke(New MethodInvoker(AddressOf Button.PerformClick))
                 Exit Sub
             End If
         Next
