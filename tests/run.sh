@@ -6,9 +6,10 @@ top=$(cd "$(dirname "$0")/.." && pwd)
 dotnet build "$top/stubs/StandIn/StandIn.vbproj" -nologo -v q
 dotnet build "$top/tests/ValleDor.Tests/ValleDor.Tests.vbproj" -nologo -v q
 runner=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}" -path "*xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" | head -1)
-export VALLEDOR_STANDIN=$(mktemp -d /tmp/valledor-tests.XXXXXX)
-rmdir "$VALLEDOR_STANDIN"
+# Lowercase, as the program lowercases the browser's path it reads from the registry.
+export VALLEDOR_STANDIN=/tmp/valledor-tests-$$-$RANDOM
 source "$top/stubs/standin.sh" --env
 cp "$top/stubs/StandIn/bin/Debug/net48/StandIn.exe" "$windir/system32/cmd.exe"
+cp "$top/stubs/StandIn/bin/Debug/net48/StandIn.exe" "$SystemDrive/standin/browser.exe"
 cd "$top/tests/ValleDor.Tests/bin/Debug/net48"
 xvfb-run -a -s "-screen 0 1280x800x24" mono "$runner" ValleDor.Tests.dll -parallel none -noshadow "$@"

@@ -6,9 +6,10 @@
 Module Program
 
     Function Main(ByVal Args As String()) As Integer
-        Dim Nome As String = Path.GetFileNameWithoutExtension(Reflection.Assembly.GetEntryAssembly().Location).ToLower()
-        If Nome = "browser" Then
-            File.AppendAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "addresses.txt"), String.Join(" ", Args.Where(Function(a) a <> "--")) & vbLf)
+        ' The program may start it by a path written with backslashes.
+        Dim Sede As String = Reflection.Assembly.GetEntryAssembly().Location.Replace("\", "/")
+        If Path.GetFileNameWithoutExtension(Sede).ToLower() = "browser" Then
+            File.AppendAllText(Path.Combine(Path.GetDirectoryName(Sede), "addresses.txt"), String.Join(" ", Args.Where(Function(a) a <> "--")) & vbLf)
             Return 0
         End If
         ' cmd.exe: Mono hands the command line on split at spaces, so it is joined again.

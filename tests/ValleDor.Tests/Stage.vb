@@ -89,7 +89,7 @@ Module Stage
             If Button IsNot Nothing Then
                 ' Mono's own message box draws its text itself.
                 Dim Text As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Messages.Add(If(Text IsNot Nothing, Text.GetValue(f), String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))))
+                Messages.Add(If(Text IsNot Nothing, Text.GetValue(f), String.Join(" ", f.Controls.OfType(Of Control).Where(Function(c) TypeOf c Is Label Or TypeOf c Is TextBox).Select(Function(l) l.Text))))
                 Replies.Dequeue()
                 f.BeginInvoke(New MethodInvoker(AddressOf Button.PerformClick))
                 Exit Sub
