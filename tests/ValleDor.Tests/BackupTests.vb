@@ -1,4 +1,5 @@
 Public Class BackupTests
+    Inherits OnTheStandIn
 
     Shared Function Dialog() As Form
         Return Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(d) d.Name = "BackUpDialog")
@@ -41,7 +42,7 @@ Public Class BackupTests
 
         Reset()
         CommandLine("-import", Backup)
-        Reply("Ok", "Done")
+        Reply("Ok", "Close")
         Start()
         Assert.Equal("Tiles data not found, please select another folder.", Messages(0))
     End Sub

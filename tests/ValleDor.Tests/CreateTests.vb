@@ -1,4 +1,5 @@
 Public Class CreateTests
+    Inherits OnTheStandIn
 
     Shared Function Picture(ByVal Name As String, ByVal Width As Integer, ByVal Height As Integer) As String
         Dim File As String = Path.Combine(Path.GetTempPath(), Name & ".png")

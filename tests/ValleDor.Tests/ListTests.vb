@@ -1,4 +1,5 @@
 Public Class ListTests
+    Inherits OnTheStandIn
 
     Shared Function Records(ByVal f As ValleDor.MainForm) As List(Of String())
         Return f.TileListTemp.Items.Cast(Of Object).Select(Function(i) Split(i.ToString, ".._ValleDor.._")).ToList()

@@ -1,4 +1,5 @@
 Public Class SearchTests
+    Inherits OnTheStandIn
 
     <Fact>
     Sub EnterListsTheMatchesOfTheShownListAndChoosingOneSelectsIt()

@@ -1,4 +1,5 @@
 Public Class SettingsTests
+    Inherits OnTheStandIn
 
     <Fact>
     Sub ACustomColourAndAllUsersAreSavedAndUsedByTheNextTileAndStart()

@@ -1,4 +1,5 @@
 Public Class SourcesTests
+    Inherits OnTheStandIn
 
     Shared Sub Shortcut(ByVal Link As String, ByVal Target As String, ByVal Arguments As String)
         Directory.CreateDirectory(Path.GetDirectoryName(Link))

@@ -2,6 +2,16 @@
 ' the Windows stand-in that tests/run.sh lays out, and answers its message boxes and menus.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+''' <summary>Each test class runs on the stand-in and leaves no form behind.</summary>
+Public MustInherit Class OnTheStandIn
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+    End Sub
+
+End Class
+
 Module Stage
 
     Public ReadOnly Drive As String = Environment.GetEnvironmentVariable("SystemDrive")
@@ -19,9 +29,7 @@ Module Stage
     ''' </summary>
     Sub Reset(Optional ByVal Build As String = "9600")
         CommandLine()
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            f.Dispose()
-        Next
+        CloseAll()
         For Each d As String In {ValleDorFolder, TileShortcuts, Desktop, Drive & "/ProgramData/Microsoft/Windows/Start Menu/",
                                  Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Microsoft/Windows/Start Menu/Programs"}
             If Directory.Exists(d) Then Directory.Delete(d, True)
@@ -30,6 +38,21 @@ Module Stage
         Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows NT\CurrentVersion", "CurrentBuildNumber", Build)
         Messages.Clear()
         Replies.Clear()
+    End Sub
+
+    ''' <summary>Disposes every form here, on the test's thread: left to the finalizer, Mono's forms fail on GDI+.</summary>
+    Sub CloseAll()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        With ValleDor.My.MyProject.Forms
+            .MainForm = Nothing
+            .BackUpDialog = Nothing
+            .PelleraBottom = Nothing
+            .PelleraSettings = Nothing
+            .PelleraToastNotification = Nothing
+            .CommandLineHelp = Nothing
+        End With
     End Sub
 
     ''' <summary>Shows the main window as the program starts it, and waits until its lists are read.</summary>
@@ -85,6 +108,12 @@ Module Stage
             End If
         End If
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            ' "Close" closes the backup dialog, whose button stays disabled when there is nothing to do.
+            If Replies.Peek() = "Close" And f.Name = "BackUpDialog" Then
+                Replies.Dequeue()
+                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                Exit Sub
+            End If
             Dim Button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = Replies.Peek() And f.Modal)
             If Button IsNot Nothing Then
                 ' Mono's own message box draws its text itself.

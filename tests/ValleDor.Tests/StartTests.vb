@@ -1,4 +1,5 @@
 Public Class StartTests
+    Inherits OnTheStandIn
 
     <Fact>
     Sub StartsFadedInWithTheListsFilled()
