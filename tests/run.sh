@@ -15,6 +15,6 @@ cd "$top/tests/ValleDor.Tests/bin/Debug/net48"
 # A display of its own: Xvfb picks a free number and writes it once it takes clients.
 display=$(mktemp)
 Xvfb -displayfd 3 -screen 0 1280x800x24 -nolisten tcp 3>"$display" >/dev/null 2>&1 &
-trap "kill $! 2>/dev/null; rm -f $display" EXIT
+trap "kill $! 2>/dev/null; rm -rf $display $VALLEDOR_STANDIN" EXIT
 for i in $(seq 300); do [ -s "$display" ] && break; sleep 0.1; done
 DISPLAY=:$(cat "$display") mono "$runner" ValleDor.Tests.dll -parallel none -noshadow "$@"
