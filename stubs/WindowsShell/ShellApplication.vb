@@ -30,18 +30,6 @@ Public Class Folder
         _path = dir
     End Sub
 
-    Public ReadOnly Property Title As String
-        Get
-            Return LastName(_path)
-        End Get
-    End Property
-
-    Public ReadOnly Property Self As FolderItem
-        Get
-            Return New FolderItem(_path, Title)
-        End Get
-    End Property
-
     ' The item of that name in this folder, or Nothing when there is none.
     Public Function ParseName(name As String) As FolderItem
         If String.IsNullOrEmpty(name) Then Return Nothing
@@ -60,37 +48,25 @@ End Class
 <ComVisible(True)>
 Public Class FolderItem
 
-    Private ReadOnly _path As String
-    Private ReadOnly _name As String
+    Public ReadOnly Property Path As String
+    Public ReadOnly Property Name As String
 
     Friend Sub New(itemPath As String, name As String)
-        _path = itemPath
-        _name = name
+        Path = itemPath
+        Me.Name = name
     End Sub
-
-    Public ReadOnly Property Path As String
-        Get
-            Return _path
-        End Get
-    End Property
-
-    Public ReadOnly Property Name As String
-        Get
-            Return _name
-        End Get
-    End Property
 
     ' For a link: "Unpin from Tas&kbar" when it (or a link of the same name) is in the
     ' taskbar pin folder, else "Pin to Tas&kbar". Nothing for other items.
     Public Function Verbs() As List(Of FolderItemVerb)
         Dim list As New List(Of FolderItemVerb)()
-        If Not File.Exists(_path) OrElse Not _name.EndsWith(".lnk", StringComparison.OrdinalIgnoreCase) Then Return list
-        Dim pinned As String = IO.Path.Combine(FolderItemVerb.PinFolder, _name)
-        Dim folder As String = _path.Substring(0, _path.Length - _name.Length)
+        If Not File.Exists(Path) OrElse Not Name.EndsWith(".lnk", StringComparison.OrdinalIgnoreCase) Then Return list
+        Dim pinned As String = IO.Path.Combine(FolderItemVerb.PinFolder, Name)
+        Dim folder As String = Path.Substring(0, Path.Length - Name.Length)
         If File.Exists(pinned) OrElse SameFolder(folder, FolderItemVerb.PinFolder) Then
-            list.Add(New FolderItemVerb("Unpin from Tas&kbar", _path, _name, False))
+            list.Add(New FolderItemVerb("Unpin from Tas&kbar", Path, Name, False))
         Else
-            list.Add(New FolderItemVerb("Pin to Tas&kbar", _path, _name, True))
+            list.Add(New FolderItemVerb("Pin to Tas&kbar", Path, Name, True))
         End If
         Return list
     End Function
@@ -107,13 +83,13 @@ End Class
 <ComVisible(True)>
 Public Class FolderItemVerb
 
-    Private ReadOnly _name As String
+    Public ReadOnly Property Name As String
     Private ReadOnly _item As String
     Private ReadOnly _itemName As String
     Private ReadOnly _pin As Boolean
 
     Friend Sub New(name As String, item As String, itemName As String, pin As Boolean)
-        _name = name
+        Me.Name = name
         _item = item
         _itemName = itemName
         _pin = pin
@@ -123,12 +99,6 @@ Public Class FolderItemVerb
         Get
             Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData),
                                 "Microsoft", "Internet Explorer", "Quick Launch", "User Pinned", "TaskBar")
-        End Get
-    End Property
-
-    Public ReadOnly Property Name As String
-        Get
-            Return _name
         End Get
     End Property
 

@@ -13,10 +13,6 @@ Public Class WshShell
     Public Function SpecialFolders(name As String) As String
         Select Case If(name, "").ToLowerInvariant()
             Case "desktop" : Return Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-            Case "allusersdesktop" : Return Environment.GetFolderPath(Environment.SpecialFolder.CommonDesktopDirectory)
-            Case "startmenu" : Return Environment.GetFolderPath(Environment.SpecialFolder.StartMenu)
-            Case "programs" : Return Environment.GetFolderPath(Environment.SpecialFolder.Programs)
-            Case "appdata", "roaming" : Return Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
             Case Else : Return ""
         End Select
     End Function
