@@ -98,8 +98,8 @@ Partial Public Class BackUpDialog
     ''' <summary>
     ''' Dispatches on MainForm.BackupFunc. The picker and confirmation modes only set the labels and
     ''' start Fade, and FadeTick runs the work. CMDImport and CMDExport do their work here and then
-    ''' close MainForm. Every cancel path sets MainForm opacity to 0.91 and PelleraBottom opacity back
-    ''' to 1, clears BackupFunc and closes.
+    ''' close the dialog and MainForm, which ends the program. Every cancel path sets MainForm
+    ''' opacity to 0.91 and PelleraBottom opacity back to 1, clears BackupFunc and closes.
     ''' </summary>
     Sub BackUpDialogLoad(ByVal sender As Object, ByVal e As EventArgs)
         FixDpi()
@@ -132,13 +132,16 @@ Partial Public Class BackUpDialog
         Try
             If files.Length = 0 Then
                 MainForm.PelleraMSG("Tiles data not found, please select another folder.", "Ok")
+						Me.Close()
 						MainForm.Close	
             else
                 ImportTiles()
+							Me.Close()
 							MainForm.close
             End If
         Catch
             MainForm.PelleraMSG("Tiles data not found, please select another folder.", "Ok")
+					Me.Close()
 					MainForm.Close
         End Try
 			End If
@@ -171,6 +174,7 @@ Partial Public Class BackUpDialog
 				MainForm.ManageTileList
             If MainForm.TileListTemp.Items.Count = 0 then
 					MainForm.PelleraMSG("You need to create at least 1 tile in order to use this function", "Ok")
+                Me.Close()
                 MainForm.Close()
             End If
 
@@ -207,6 +211,7 @@ Partial Public Class BackUpDialog
                 End If
             Catch
 					MainForm.PelleraMSG("The folder " & MainForm.BackupFolder & " can not be used, please select another folder.", "")
+                    Me.Close()
                     MainForm.Close()
 					
             End Try
@@ -218,6 +223,7 @@ Partial Public Class BackUpDialog
             If MainForm.OsVersion = "Windows 8.1" Then
                 If Advanced_Export() = False then ExportTiles()
             End If
+            Me.Close()
             MainForm.Close()
         End If
 

@@ -17,16 +17,14 @@ Public Class BackupTests
         Dim Backup As String = Path.Combine(Path.GetTempPath(), "valledor-backup-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Backup)
         CommandLine("-export", Backup)
-        Reply("Done")
-        Start()
+        Assert.True(Start().IsDisposed)
         Dim Exported As String = Backup & "/ValleDor exported tiles/"
         Assert.Equal(2, Directory.GetFiles(Exported, "*.xml").Length)
         Assert.Equal(10, Directory.GetFiles(Exported & "Tile Images").Length)
 
         Reset()
         CommandLine("-import", Exported)
-        Reply("Done")
-        Start()
+        Assert.True(Start().IsDisposed)
         CommandLine()
         f = Start()
         Dim After As List(Of String()) = ListTests.Records(f)
@@ -42,8 +40,9 @@ Public Class BackupTests
 
         Reset()
         CommandLine("-import", Backup)
+        ' "Close" only ends a dialog that stayed open after the message.
         Reply("Ok", "Close")
-        Start()
+        Assert.True(Start().IsDisposed)
         Assert.Equal("Tiles data not found, please select another folder.", Messages(0))
     End Sub
 
