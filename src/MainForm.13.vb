@@ -685,8 +685,8 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Looks for the typed text in the list that is shown; the matches go to Search_Listbox and
-    ''' Search_Index keeps their place in that list.
+    ''' Looks for the typed text in the list that is shown; the matches go to Search_Listbox, under
+    ''' the search box, and Search_Index keeps their place in that list.
     ''' </summary>
     Sub Search_ButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         Search_Listbox.Items.Clear()
@@ -704,6 +704,7 @@ Partial Public Class MainForm
             End If
         Next
         Search_Index = Trovati.ToArray()
+        Search_Listbox.Location = New Point(Search_TBox.Left, Search_TBox.Bottom)
         Search_Listbox.Visible = Trovati.Count > 0
         If Trovati.Count > 0 Then Search_Listbox.BringToFront()
     End Sub

@@ -15,6 +15,7 @@ Public Class SearchTests
         f.Search_TBoxKeyDown(Box, New KeyEventArgs(Keys.Enter))
         Assert.Equal({"Mail Client", "Music"}, Matches.Items.Cast(Of String).OrderBy(Function(n) n))
         Assert.True(Matches.Visible)
+        Assert.True(f.ClientRectangle.Contains(Matches.Bounds))
         Matches.SelectedItem = "Music"
         Assert.Equal("Music", f.TileList.SelectedItem)
         Assert.Equal("Music", f.textBox2.Text)
