@@ -459,13 +459,20 @@ Partial Public Class MainForm
         For Each Opzione As CheckBox In {checkBox1, checkBox2, checkBox3, checkBox4, checkBox5}
             Opzione.Checked = False
         Next
+        ColoreNuovaTile()
+        label14.Text = "#FFFFFF"
+        button1.Text = "Create Tile"
+        TaskAttuale = "Nuova Tile"
+    End Sub
+
+    ''' <summary>
+    ''' Puts the colour of the chosen mode into the editor, for a new tile.
+    ''' </summary>
+    Public Sub ColoreNuovaTile()
         If AutoColor = "True" Then label9.Text = "#2D8AEF"
         If CustomColor = "True" Then label9.Text = "#" & CustomColorValue
         If RandomColor = "True" Then label9.Text = ColoriCasuali()
         If LastColor = "True" Then label9.Text = "#" & LastColorValue
-        label14.Text = "#FFFFFF"
-        button1.Text = "Create Tile"
-        TaskAttuale = "Nuova Tile"
     End Sub
 
     Sub BottoneNuovoClick(ByVal sender As Object, ByVal e As EventArgs)

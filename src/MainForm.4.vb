@@ -243,7 +243,7 @@ Partial Public Class MainForm
                             CustomColorValue = "2D8AEF"
                         End If
                         If check = True Then
-                            Dim myColor As Color = ColorTranslator.FromHtml("#" & CustomColorValue)
+                            Dim myColor As Color = ColorTranslator.FromHtml("#" & Linea1)
                             CustomColorValue = Linea1
                         End If
                     Catch
@@ -286,7 +286,7 @@ Partial Public Class MainForm
                             LastColorValue = "2D8AEF"
                         End If
                         If check = True Then
-                            Dim myColor As Color = ColorTranslator.FromHtml("#" & LastColorValue)
+                            Dim myColor As Color = ColorTranslator.FromHtml("#" & Linea1)
                             LastColorValue = Linea1
                         End If
                     Catch

@@ -55,6 +55,7 @@ Public Class PelleraSettings
         MainForm.LastColor = LastColorScelta.Checked.ToString
         MainForm.UserTileFolder = If(TuttiScelta.Checked, "allusers", "currentuser")
         MainForm.SaveSettings()
+        If MainForm.TaskAttuale = "Nuova Tile" Then MainForm.ColoreNuovaTile()
         Close()
     End Sub
 

@@ -5,6 +5,7 @@ Public Class SettingsTests
     Sub ACustomColourAndAllUsersAreSavedAndUsedByTheNextTileAndStart()
         Reset()
         Dim f = Start()
+        f.textBox2.Text = "Typed"
         f.BottoneSettingsClick(Nothing, EventArgs.Empty)
         Dim Settings As Form = Application.OpenForms.OfType(Of ValleDor.PelleraSettings).Single()
         Part(Settings, "CustomColorScelta").Checked = True
@@ -12,8 +13,8 @@ Public Class SettingsTests
         Part(Settings, "TuttiScelta").Checked = True
         Settings.Controls.OfType(Of Button).Single(Function(b) b.Text = "Save").PerformClick()
         Assert.Contains("CustomColor_Value=A1B2C3", File.ReadAllText(ValleDorFolder & "ValleDor.ini"))
-        f.BottoneNuovoClick(Nothing, EventArgs.Empty)
         Assert.Equal("#A1B2C3", f.label9.Text)
+        Assert.Equal("Typed", f.textBox2.Text)
         f.Close()
 
         f = Start()
@@ -22,6 +23,17 @@ Public Class SettingsTests
         Assert.True(File.Exists(Drive & "/ProgramData/Microsoft/Windows/Start Menu/Shared (ValleDor).lnk"))
         Assert.Equal({"Shared (All Users)"}, f.TileList.Items.Cast(Of String))
         f.Close()
+    End Sub
+
+    <Fact>
+    Sub ABadSavedColourFallsBackToTheDefault()
+        For Each Mode As String In {"CustomColor", "LastUsedColor"}
+            Reset()
+            File.WriteAllText(ValleDorFolder & "ValleDor.ini", Mode & "=True" & vbCrLf & Mode & "_Value=GGGGGG" & vbCrLf)
+            Dim f = Start()
+            Assert.Equal("#2D8AEF", f.label9.Text)
+            f.Close()
+        Next
     End Sub
 
     <Fact>
