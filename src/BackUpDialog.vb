@@ -612,7 +612,8 @@ Partial Public Class BackUpDialog
                     Try
                         My.Computer.FileSystem.RenameFile(path5(9) & "EvnoZa00000000000000000.png", "EvnoZa00000000000000000SmallTile.png")
                     Catch
-                        My.Computer.FileSystem.RenameFile(path5(9) & "00000000000000000000000000000000000.png", "EvnoZa00000000000000000SmallTile.png")
+                        ' No old small image: the square image, renamed above, stands in for it.
+                        My.Computer.FileSystem.CopyFile(path5(9) & "EvnoZa0000000000000000000SquareTile.png", path5(9) & "EvnoZa00000000000000000SmallTile.png")
                     End Try
 
                     ' Creating small tile image for w8 tile
@@ -653,9 +654,9 @@ Partial Public Class BackUpDialog
 					Dim nome As String
 					nome = path5(0)
                     Dim BigCheck = path5(6)
-                    ' Pads the name with spaces to exactly 50 characters, so it has a fixed length
-                    ' in the template.
-                    Do Until nome.Length = 50
+                    ' Pads the name with spaces to 50 characters, so it has a fixed length in the
+                    ' template. A longer name is left as it is.
+                    Do Until nome.Length >= 50
                         nome = nome & " "
                         Application.DoEvents()
                     Loop

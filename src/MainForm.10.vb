@@ -55,7 +55,7 @@ Public Sub CreateTaskBarAppClick(sender As Object, e As EventArgs)
 			Dim folderItem = folder.ParseName(ShortcutTitle.Replace(VBNewLine,"")   & " (ValleDor).lnk")
 			Dim verbs = folderItem.Verbs
 			For Each verb in verbs
-				If verb.name.ToString().Contains(PinAction) Then verb.Doit()
+				If PinAction <> "" AndAlso verb.name.ToString().Contains(PinAction) Then verb.Doit()
 			Next
 			
 
@@ -273,12 +273,13 @@ End Sub
 		Application.DoEvents
         My.Forms.PelleraSettings.Show
     End Sub
-	Private Sub GrantFullControlToEveryone(ByVal Folder As String)
+	' Only the user who runs the program gets the rights, so other users cannot change the files
+	' that an administrator later runs from the folder.
+	Private Sub GrantFullControlToCurrentUser(ByVal Folder As String)
 		Try
 			Dim DirInfo As DirectorySecurity = Directory.GetAccessControl(Folder)
-			Dim everyoneIdentifier As SecurityIdentifier = New SecurityIdentifier(WellKnownSidType.WorldSid, Nothing)
-			Dim everyoneAccount As NTAccount = TryCast(everyoneIdentifier.Translate(GetType(NTAccount)), NTAccount)
-			Dim Rule As New FileSystemAccessRule(everyoneAccount, FileSystemRights.FullControl, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow)
+			Dim userIdentifier As SecurityIdentifier = WindowsIdentity.GetCurrent().User
+			Dim Rule As New FileSystemAccessRule(userIdentifier, FileSystemRights.FullControl, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow)
 			DirInfo.AddAccessRule(Rule)
 			Directory.SetAccessControl(Folder,DirInfo)
 		Catch

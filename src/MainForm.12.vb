@@ -82,7 +82,23 @@ Partial Public Class MainForm
 
                 If fi(i).ToString.Contains("- ValleDor") Or fi(i).ToString.Contains(" (ValleDor)") Then
                     Try
-                        System.IO.File.Delete(Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Windows\Start Menu\Programs\" & fi(i).Name)
+                        ' The scan takes subfolders too, so the shortcut is deleted where it was found.
+                        System.IO.File.Delete(fi(i).FullName)
+                    Catch
+                    End Try
+                End If
+
+            Next
+        Catch
+
+        End Try
+
+        Try
+            For i = 0 To fi5.Length - 1
+
+                If fi5(i).ToString.Contains("- ValleDor") Or fi5(i).ToString.Contains(" (ValleDor)") Then
+                    Try
+                        System.IO.File.Delete(fi5(i).FullName)
                     Catch
                     End Try
                 End If
@@ -233,9 +249,9 @@ Partial Public Class MainForm
                         colverbs = objfolderitem.Verbs
                         For Each verb As Object In colverbs
                             ' Every verb whose name contains the text is invoked, not just the
-                            ' first. An exception here skips the delete below and moves on to the
-                            ' next pin.
-                            If verb.name.ToString.Contains(dress) Then verb.Doit
+                            ' first; an empty text, from a failed lookup, matches none. An
+                            ' exception here skips the delete below and moves on to the next pin.
+                            If dress <> "" AndAlso verb.name.ToString.Contains(dress) Then verb.Doit
                         Next
                         System.IO.File.Delete(fi42(dl).FullName)
                     End If
@@ -258,7 +274,7 @@ Partial Public Class MainForm
                         objfolderitem = objfolder.ParseName(fi42(dl).Name)
                         colverbs = objfolderitem.Verbs
                         For Each verb As Object In colverbs
-                            If verb.name.ToString.Contains(nick) Then verb.Doit
+                            If nick <> "" AndAlso verb.name.ToString.Contains(nick) Then verb.Doit
                         Next
                         System.IO.File.Delete(fi42(dl).FullName)
                     End If

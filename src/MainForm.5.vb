@@ -232,7 +232,7 @@ Partial Public Class MainForm
                         System.IO.Directory.CreateDirectory(ValleDorPath)
                     Catch
                     End Try
-                    GrantFullControlToEveryone(ValleDorPath)
+                    GrantFullControlToCurrentUser(ValleDorPath)
                     System.Environment.Exit(-1)
                 End If
             Next
@@ -245,7 +245,7 @@ Partial Public Class MainForm
                 System.IO.Directory.CreateDirectory(ValleDorPath)
             Catch
             End Try
-            Try : GrantFullControlToEveryone(ValleDorPath) : Catch : End Try
+            Try : GrantFullControlToCurrentUser(ValleDorPath) : Catch : End Try
             System.Environment.Exit(-1)
         End If
 

@@ -15,6 +15,7 @@ Partial Public Class MainForm
 
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\Shell\Associations\UrlAssociations\http\UserChoice", "ProgId", Nothing) Is Nothing Then
                 MsgBox("Error 1")
+                Exit Sub
             Else : BrowserPredefinito = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\Shell\Associations\UrlAssociations\http\UserChoice", "ProgId", Nothing)
             End If
 

@@ -84,13 +84,16 @@ Partial Public Class MainForm
 						
 					End If
 					
-					' Windows 8.1 starts from the same two names as Windows 8. It switches to the
-					' five-size set only when the SquareTile file exists; the other four files are
-					' not checked.
+					' Windows 8.1 starts from the same two names as Windows 8, with no tiny, wide or
+					' large image. It switches to the five-size set only when the SquareTile file
+					' exists; the other four files are not checked.
 					If OsVersion = "Windows 8.1" Then
 						
 						textBox4.Text = SplitStr(9) & "00000000000000000000000000000000000.png"
 						textBox5.Text = SplitStr(9) & "EvnoZa00000000000000000.png"
+						textBox7.Text = ""
+						textBox8.Text = ""
+						textBox9.Text = ""
 						
 						If IO.File.Exists(SplitStr(9) & "EvnoZa0000000000000000000SquareTile.png") Then
 							

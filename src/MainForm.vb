@@ -81,7 +81,7 @@ Partial Public Class MainForm
     Private ValoreTrovatoReg As String
     Private _Updatelist As String
 
-    Private Declare Function GetThreadLocale Lib "kernel32" Alias "GetThreadLocale" () As Long
+    Private Declare Function GetThreadLocale Lib "kernel32" Alias "GetThreadLocale" () As Integer
     Private Declare Function SHChangeNotify Lib "Shell32.dll" Alias "SHChangeNotify" (ByVal wEventID As Integer, ByVal uFlags As Integer, ByVal dwItem1 As Integer, ByVal dwItem2 As Integer) As Integer
     Private Declare Auto Function LoadLibrary Lib "kernel32.dll" Alias "LoadLibrary" (ByVal lpLibFileName As String) As IntPtr
     Private Declare Function FreeLibrary Lib "kernel32.dll" (ByVal hLibModule As IntPtr) As Boolean

@@ -18,7 +18,8 @@ export MONO_REGISTRY_PATH="$root/registry" MONO_IOMAP=all
 
 if [ ! -d "$MONO_REGISTRY_PATH" ]; then
     mkdir -p "$SystemDrive/Program Files/WindowsApps" "$SystemDrive/ProgramData/Microsoft/Windows/Start Menu/Programs" \
-        "$windir/system32" "$SystemDrive/standin" "$HOME/Desktop" "$LocalAppData" "$XDG_CONFIG_HOME/Microsoft/Windows/Start Menu/Programs"
+        "$windir/system32" "$SystemDrive/standin" "$HOME/Desktop" "$LocalAppData" "$XDG_CONFIG_HOME/Microsoft/Windows/Start Menu/Programs" \
+        "$XDG_CONFIG_HOME/Microsoft/Internet Explorer/Quick Launch/User Pinned/TaskBar"
     cp -r "$top/stubs/WindowsApps/." "$SystemDrive/Program Files/WindowsApps/"
     while IFS='|' read -r key name value; do
         case "$key" in ''|'#'*) continue ;; esac

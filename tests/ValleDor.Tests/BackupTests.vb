@@ -13,6 +13,13 @@ Public Class BackupTests
         f.label9.Text = "#ABCDEF"
         CreateTests.MakeTile(f, "Beta", "Square", False)
         Dim Before As List(Of String()) = ListTests.Records(f)
+        ' From the window: Export into the folder that the folder dialog offers, the desktop.
+        Reply("Export", "OK")
+        f.BottoneDebugClick(Nothing, EventArgs.Empty)
+        Pump(Function() Dialog() IsNot Nothing AndAlso Dialog().Controls.OfType(Of Button).First().Text = "Done", 15000)
+        Assert.Equal("Done", Dialog().Controls.OfType(Of Button).First().Text)
+        Assert.Equal(2, Directory.GetFiles(Desktop & "/ValleDor exported tiles", "*.xml").Length)
+        Dialog().Controls.OfType(Of Button).First().PerformClick()
         f.Close()
         Dim Backup As String = Path.Combine(Path.GetTempPath(), "valledor-backup-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Backup)
@@ -59,6 +66,12 @@ Public Class BackupTests
         Dim Pins As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Microsoft/Internet Explorer/Quick Launch/User Pinned/TaskBar"
         Assert.Single(Directory.GetFiles(Pins))
         Assert.Single(Directory.GetFiles(Desktop))
+        Dim Nested As String() = {Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Microsoft/Windows/Start Menu/Programs/Tools/Mine (ValleDor).lnk",
+                                  Drive & "/ProgramData/Microsoft/Windows/Start Menu/Programs/Tools/Shared (ValleDor).lnk"}
+        For Each Link As String In Nested
+            Directory.CreateDirectory(Path.GetDirectoryName(Link))
+            File.Copy(TileShortcuts & "Gone (ValleDor).lnk", Link)
+        Next
         Reply("Remove", "Yes")
         f.BottoneDebugClick(Nothing, EventArgs.Empty)
         Pump(Function() Dialog() IsNot Nothing AndAlso Dialog().Controls.OfType(Of Button).First().Text = "Done", 15000)
@@ -66,6 +79,7 @@ Public Class BackupTests
         Assert.False(Directory.Exists(TileShortcuts))
         Assert.Empty(Directory.GetFiles(Desktop))
         Assert.Empty(Directory.GetFiles(Pins))
+        Assert.False(Nested.Any(Function(l) File.Exists(l)))
         Dialog().Controls.OfType(Of Button).First().PerformClick()
         Assert.True(f.IsDisposed)
     End Sub

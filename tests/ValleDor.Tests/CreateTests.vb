@@ -77,6 +77,21 @@ Public Class CreateTests
         Assert.Equal("Image /nothing/here.png not found.", Messages(3))
         Assert.False(Directory.Exists(ValleDorFolder & "00000002"))
         Assert.Equal(2, Directory.GetFiles(TileShortcuts).Length)
+        ' With no default browser left, the browser fix says so and writes nothing for the browser it saw before.
+        Dim Choice As String = "Software\Microsoft\Windows\Shell\Associations\UrlAssociations\http\UserChoice"
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Choice, True).DeleteValue("ProgId")
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Classes\StandInBrowserURL", True).DeleteValue("AppUserModelId")
+        Try
+            f.textBox2.Text = "Third"
+            f.textBox4.Text = Picture("square", 150, 150)
+            Reply("Square", "OK")
+            f.button1.PerformClick()
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Choice, True).SetValue("ProgId", "StandInBrowserURL")
+        End Try
+        Assert.Equal("Error 1", Messages(4))
+        Assert.True(File.Exists(TileShortcuts & "Third (ValleDor).lnk"))
+        Assert.Null(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Classes\StandInBrowserURL", "AppUserModelId", Nothing))
         f.Close()
     End Sub
 

@@ -21,6 +21,12 @@ Public Class ListTests
         Assert.True(f.checkBox3.Checked)
         Assert.EndsWith("/images/EvnoZa0000000000000000000WideTile.png", f.textBox8.Text)
         Assert.Equal("Save Tile", f.button1.Text)
+        ' A tile still holding only the Windows 8 images shows none of the five-size set of the one before.
+        File.Move(ValleDorFolder & "00000001/images/EvnoZa0000000000000000000SquareTile.png", ValleDorFolder & "00000001/images/00000000000000000000000000000000000.png")
+        f.TileList.ClearSelected()
+        f.TileList.SelectedItem = "Second"
+        Assert.EndsWith("00000001/images/00000000000000000000000000000000000.png", f.textBox4.Text.Replace("\", "/"))
+        Assert.Equal({"", "", ""}, {f.textBox7.Text, f.textBox8.Text, f.textBox9.Text})
         f.Close()
     End Sub
 
@@ -81,6 +87,8 @@ Public Class ListTests
         Reset("9200")
         Dim f = Start()
         CreateTests.MakeTile(f, "Old Eight", "Square", False)
+        CreateTests.MakeTile(f, "No Small", "Square", False)
+        File.Delete(ValleDorFolder & "00000001/images/EvnoZa00000000000000000.png")
         f.Close()
         Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows NT\CurrentVersion", "CurrentBuildNumber", "9600")
         Reply("Yes")
@@ -94,6 +102,10 @@ Public Class ListTests
         Assert.True(File.Exists(Images & "EvnoZa0000000000000000000SquareTile.png"))
         Assert.True(File.Exists(Images & "EvnoZa0000000000000000000WideTile.png"))
         Assert.False(File.Exists(Images & "00000000000000000000000000000000000.png"))
+        For Each Image As String In {"SquareTile", "WideTile", "LargeTile", "TinyTile"}
+            Assert.True(File.Exists(ValleDorFolder & "00000001/images/EvnoZa0000000000000000000" & Image & ".png"))
+        Next
+        Assert.True(File.Exists(ValleDorFolder & "00000001/images/EvnoZa00000000000000000SmallTile.png"))
         Dim Text As String = BitConverter.ToString(File.ReadAllBytes(TileShortcuts & "Old Eight (ValleDor).lnk"))
         Assert.Contains(BitConverter.ToString(System.Text.Encoding.Unicode.GetBytes("Old Eight".PadRight(50))), Text)
         f.Close()

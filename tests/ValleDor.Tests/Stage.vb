@@ -116,6 +116,10 @@ Module Stage
             End If
             Dim Button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = Replies.Peek() And f.Modal)
             If Button IsNot Nothing Then
+                ' Mono's folder dialog gives no folder until one is clicked in its tree: its first folder is taken.
+                For Each Tree As TreeView In f.Controls.OfType(Of TreeView)
+                    If Tree.SelectedNode Is Nothing AndAlso Tree.Nodes.Count > 0 Then Tree.SelectedNode = Tree.Nodes(0)
+                Next
                 ' Mono's own message box draws its text itself.
                 Dim Text As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(Text IsNot Nothing, Text.GetValue(f), String.Join(" ", f.Controls.OfType(Of Control).Where(Function(c) TypeOf c Is Label Or TypeOf c Is TextBox).Select(Function(l) l.Text))))
