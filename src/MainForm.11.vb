@@ -87,10 +87,12 @@ Partial Public Class MainForm
             key = key.OpenSubKey(ext)
             If key IsNot Nothing Then
                 Dim applicationType As String = key.GetValue("").ToString
+                key.Close()
                 If applicationType <> "" Then
                     ' A missing command key throws here, and the function then returns Nothing.
                     key = Registry.ClassesRoot.OpenSubKey(applicationType & "\Shell\Open\Command")
                     handler = key.GetValue("").ToString
+                    key.Close()
                     ' Keeps the first quoted segment. "C:\a\b.exe" "%1" gives C:\a\b.exe. An
                     ' unquoted command gives "".
                     handler = Regex.Match(handler, "\""(.*?)\""").Groups(0).Value
@@ -196,19 +198,19 @@ Partial Public Class MainForm
                                     ' Each hive is handled in its own Try, so a missing key or
                                     ' denied access in one does not skip the others.
                                     Dim DeleteCU As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Classes\" + BrowserPredefinito, True)
-                                    DeleteCU.DeleteValue("AppUserModelId")
+                                    DeleteCU.DeleteValue("AppUserModelId", False)
                                     DeleteCU.Close()
                                 Catch
                                 End Try
                                 Try
                                     Dim DeleteCU As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\Classes\" + BrowserPredefinito, True)
-                                    DeleteCU.DeleteValue("AppUserModelId")
+                                    DeleteCU.DeleteValue("AppUserModelId", False)
                                     DeleteCU.Close()
                                 Catch
                                 End Try
                                 Try
                                     Dim DeleteCU As Microsoft.Win32.RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(BrowserPredefinito, True)
-                                    DeleteCU.DeleteValue("AppUserModelId")
+                                    DeleteCU.DeleteValue("AppUserModelId", False)
                                     DeleteCU.Close()
                                 Catch
                                 End Try
@@ -242,6 +244,7 @@ Partial Public Class MainForm
                         End If
                     End If
                 Next
+                localKey.Close()
             Catch
             End Try
         Next
@@ -258,8 +261,8 @@ Partial Public Class MainForm
                         If UserName <> Environment.UserName Then
                             ' Mounts this profile's classes hive under a fixed name. Shell waits
                             ' with no timeout, so the hive is loaded before the writes below. The
-                            ' path is built from the profile folder's name under C:\Users.
-                            Shell("reg load ""HKU\PelleraTemp"" ""C:\Users\" + UserName.Replace("""", "") + "\AppData\Local\Microsoft\Windows\UsrClass.dat""", AppWinStyle.Hide, True, -1)
+                            ' path is built from the profile's own folder.
+                            Shell("reg load ""HKU\PelleraTemp"" """ + ProfileImagePath.Replace("""", "") + "\AppData\Local\Microsoft\Windows\UsrClass.dat""", AppWinStyle.Hide, True, -1)
                             Dim Browsers = "SOFTWARE\Clients\StartMenuInternet,SOFTWARE\Wow6432Node\Clients\StartMenuInternet"
                             Dim SplBrowsers As String() = Browsers.Split(",")
 
@@ -295,6 +298,7 @@ Partial Public Class MainForm
                                             End If
                                         End If
                                     Next
+                                    localKey.Close()
                                 Catch
                                 End Try
                             Next
@@ -316,6 +320,7 @@ Partial Public Class MainForm
                     End If
                 End Using
             Next
+            SubKey.Close()
 
         Catch
         End Try

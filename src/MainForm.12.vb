@@ -169,6 +169,7 @@ Partial Public Class MainForm
                 End Try
             End Using
         Next
+        rk.Close()
 
         Dim dirInfo4 As Object
         Dim fi4() As System.IO.FileInfo
@@ -348,6 +349,9 @@ Partial Public Class MainForm
             ' Drawn at Size - 1 square, so for Size 48 the picture covers 47 by 47 pixels and the
             ' last row and column stay transparent.
             g.DrawImage(bmp, 0, 0, Size - 1, Size - 1)
+            g.Dispose()
+            bmp.Dispose()
+            stm.Dispose()
             bmp = icn
             ' The file is written in BMP format although it carries the .ico extension.
             bmp.Save((ValleDorPath & "\Icons\" & NomeApp & "-" & Size & ".ico").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
@@ -403,6 +407,8 @@ Partial Public Class MainForm
             Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(icn)
             g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
             g.DrawImage(bmp, 0, 0, Size - 1, Size - 1)
+            g.Dispose()
+            bmp.Dispose()
             bmp = icn
             bmp.Save((ValleDorPath & "\Icons\" & NomeApp & "-" & Size & ".ico").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
             System.Windows.Forms.Application.DoEvents()

@@ -413,6 +413,7 @@ Partial Public Class MainForm
                 If _args.Item(0).ToLower = "-import" Then
                     BackupFunc = "CMDImport"
                     BackupFolder = _args.Item(1)
+                    BackupFolder = BackupFolder.Replace(ChrW(34), "")
                     BackUpDialog.ShowDialog(Me)
                     ' This sets "import" rather than the "close" used by the other one-shot
                     ' actions.

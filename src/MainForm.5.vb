@@ -19,7 +19,7 @@ Partial Public Class MainForm
 
                     Dim DriveProgramFiles As String = Environment.GetEnvironmentVariable("SystemDrive")
                     DriveProgramFiles = DriveProgramFiles.Substring(0, DriveProgramFiles.Length - 1)
-                    Shell(DriveProgramFiles & ":\windows\system32\cmd.exe /c wmic qfe get >> " & System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\ValleDor_Debug.txt", AppWinStyle.Hide)
+                    Shell(DriveProgramFiles & ":\windows\system32\cmd.exe /c wmic qfe get >> """ & System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\ValleDor_Debug.txt""", AppWinStyle.Hide)
 
                     MessageBox.Show("File ValleDor_Debug.txt has been created on your desktop", "ValleDor", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     _isCommandLine = "close"
@@ -43,6 +43,7 @@ Partial Public Class MainForm
                 If CommandLineArgs(0).ToLower = "-import" Then
                     BackupFunc = "CMDImport"
                     BackupFolder = CommandLineArgs(1)
+                    BackupFolder = BackupFolder.Replace(Chr(34), "")
                     BackUpDialog.ShowDialog(Me)
                     _isCommandLine = "import"
                     Exit Function
@@ -437,7 +438,7 @@ Partial Public Class MainForm
             AutoRefresManager()
             AfterLoad.Enabled = False
             If TileListTemp.Items.Count > 0 Then
-                For x8_1 As Integer = 0 To TileListTemp.Items.Count
+                For x8_1 As Integer = 0 To TileListTemp.Items.Count - 1
                     Try
                         Dim split8_1 As Object = Split(TileListTemp.Items(x8_1).ToString, ".._ValleDor.._")
                         If OsVersion = "Windows 8.1" Then

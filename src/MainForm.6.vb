@@ -23,11 +23,11 @@ Partial Public Class MainForm
             Else
             End If
 
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\" & BrowserPredefinito)
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\" & BrowserPredefinito).Close()
             ' Each machine-wide write has its own Try, so a denied write there does not stop the
             ' current-user and class-root writes that follow.
-            Try : My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\" & BrowserPredefinito) : Catch : End Try
-            My.Computer.Registry.ClassesRoot.CreateSubKey(BrowserPredefinito)
+            Try : My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\" & BrowserPredefinito).Close() : Catch : End Try
+            My.Computer.Registry.ClassesRoot.CreateSubKey(BrowserPredefinito).Close()
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Classes\" & BrowserPredefinito, "AppUserModelId", "Microsoft.InternetExplorer.Default")
             Try : My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Classes\" & BrowserPredefinito, "AppUserModelId", "Microsoft.InternetExplorer.Default") : Catch : End Try
             My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\" & BrowserPredefinito, "AppUserModelId", "Microsoft.InternetExplorer.Default")
@@ -50,8 +50,8 @@ Partial Public Class MainForm
             Catch
             End Try
 
-            Try : My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\open\command\") : Catch : End Try
-            Try : My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\opennewwindow\command\") : Catch : End Try
+            Try : My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\open\command\").Close() : Catch : End Try
+            Try : My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\opennewwindow\command\").Close() : Catch : End Try
             Try : My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\open\command\", "", pr.ToString.Replace("" & Chr(34) & "%1" & Chr(34) & "", "")) : Catch : End Try
             Try : My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\opennewwindow\command\", "", pr.ToString.Replace("" & Chr(34) & "%1" & Chr(34) & "", "")) : Catch : End Try
         Catch
@@ -137,7 +137,7 @@ Partial Public Class MainForm
         Try
             ' The extension is taken before variables are expanded and quotes removed. If the path
             ' has invalid characters, ext stays Nothing and no Office branch below applies.
-            ext = System.IO.Path.GetExtension(textBox3.Text)
+            ext = System.IO.Path.GetExtension(textBox3.Text).ToLower
         Catch
         End Try
 
@@ -235,7 +235,7 @@ Partial Public Class MainForm
         ' Web links and shell: targets clear all four options.
         If textBox3.Text.ToLower.Contains("www.") Then
             Try
-                textBox3.Text = Regex.Replace(textBox3.Text, "www.", "www.", RegexOptions.IgnoreCase)
+                textBox3.Text = Regex.Replace(textBox3.Text, "www\.", "www.", RegexOptions.IgnoreCase)
                 checkBox2.Checked = False
                 checkBox3.Checked = False
                 checkBox4.Checked = False

@@ -35,6 +35,7 @@ Partial Public Class MainForm
             If _isCommandLine = "si" Then
                 MessageBox.Show("Please insert the tile name.", "ValleDor", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.Close()
+                Exit Sub
             End If
             If BackupFunc = "Import" Then
                 Ricorda = "no"
@@ -48,6 +49,7 @@ Partial Public Class MainForm
             If _isCommandLine = "si" Then
                 MessageBox.Show("Please choose a program/folder/website.", "ValleDor", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.Close()
+                Exit Sub
             End If
             If BackupFunc = "Import" Then
                 Ricorda = "no"
@@ -61,6 +63,7 @@ Partial Public Class MainForm
             If _isCommandLine = "si" Then
                 MessageBox.Show("Please choose the tile image.", "ValleDor", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.Close()
+                Exit Sub
             End If
             If BackupFunc = "Import" Then
                 Ricorda = "no"
@@ -105,6 +108,7 @@ Partial Public Class MainForm
                     If _isCommandLine = "si" Then
                         MsgBox("Image " & textBox4.Text & " not found.", MsgBoxStyle.Critical, "ValleDor")
                         Me.Close()
+                        Exit Sub
                     End If
                     If BackupFunc = "Import" Then
                         Ricorda = "no"
@@ -137,6 +141,7 @@ Partial Public Class MainForm
                     If _isCommandLine = "si" Then
                         MsgBox("Image " & textBox5.Text & " not found.", MsgBoxStyle.Critical, "ValleDor")
                         Me.Close()
+                        Exit Sub
                     End If
                     If BackupFunc = "Import" Then
                         Ricorda = "no"
@@ -157,6 +162,7 @@ Partial Public Class MainForm
                         If _isCommandLine = "si" Then
                             MsgBox("Image " & textBox7.Text & " not found.", MsgBoxStyle.Critical, "ValleDor")
                             Me.Close()
+                            Exit Sub
                         End If
                         If BackupFunc = "Import" Then
                             Ricorda = "no"
@@ -176,6 +182,7 @@ Partial Public Class MainForm
                         If _isCommandLine = "si" Then
                             MsgBox("Image " & textBox8.Text & " not found.", MsgBoxStyle.Critical, "ValleDor")
                             Me.Close()
+                            Exit Sub
                         End If
                         If BackupFunc = "Import" Then
                             Ricorda = "no"
@@ -195,6 +202,7 @@ Partial Public Class MainForm
                         If _isCommandLine = "si" Then
                             MsgBox("Image " & textBox9.Text & " not found.", MsgBoxStyle.Critical, "ValleDor")
                             Me.Close()
+                            Exit Sub
                         End If
                         If BackupFunc = "Import" Then
                             Ricorda = "no"
@@ -469,6 +477,8 @@ Partial Public Class MainForm
                 If OsVersion = "Windows 8.1" Then
                     TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                 End If
+                TileContentImage.Dispose()
+                _assemblyafile.Dispose()
             Else
                 Try
                     Dim myFileInfo As System.IO.FileInfo
@@ -535,6 +545,8 @@ Partial Public Class MainForm
                         Catch
                         End Try
                     End If
+                    TileContentImage.Dispose()
+                    _assemblyafile.Dispose()
                 Else
                     Try
 

@@ -61,6 +61,8 @@ Public Partial Class PelleraPreview
         graphic = Graphics.FromImage(imageBitmap)
 		
 		graphic.DrawImage(image, 0, 0, newHeigth, newWidth)
+		graphic.Dispose()
+		image.Dispose()
         pictureBox1.Image = imageBitmap
 
     End Sub
@@ -152,6 +154,7 @@ Public Partial Class PelleraPreview
       G.Dispose()
       ' The 30x30 copy holds its own pixels, so the source can go; for files this frees the lock.
       bmp.Dispose()
+      resourceStream.Dispose()
       pictureBox2.Image=compressed
 			 
 			 Else

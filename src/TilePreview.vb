@@ -41,6 +41,7 @@ Public Sub ScalePic(pBox As PictureBox, imgTarget As Image)
     End If
 
     grDest.DrawImage(imgTarget, CInt(fX), CInt(fY), CInt(fWidth), CInt(fScale))
+    grDest.Dispose()
 
     pBox.Image = bmpDest
     ' The passed image is disposed here, so callers must hand over an image they no longer need.
