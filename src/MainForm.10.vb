@@ -273,13 +273,12 @@ End Sub
 		Application.DoEvents
         My.Forms.PelleraSettings.Show
     End Sub
-	' Only the user who runs the program gets the rights, so other users cannot change the files
-	' that an administrator later runs from the folder.
-	Private Sub GrantFullControlToCurrentUser(ByVal Folder As String)
+	' Only the account that uses the program gets the rights, so other users cannot change the
+	' files that an administrator later runs from the folder.
+	Private Sub GrantFullControlToUser(ByVal Folder As String, ByVal User As String)
 		Try
 			Dim DirInfo As DirectorySecurity = Directory.GetAccessControl(Folder)
-			Dim userIdentifier As SecurityIdentifier = WindowsIdentity.GetCurrent().User
-			Dim Rule As New FileSystemAccessRule(userIdentifier, FileSystemRights.FullControl, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow)
+			Dim Rule As New FileSystemAccessRule(New NTAccount(User), FileSystemRights.FullControl, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow)
 			DirInfo.AddAccessRule(Rule)
 			Directory.SetAccessControl(Folder,DirInfo)
 		Catch

@@ -29,7 +29,8 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' The runas verb needs UseShellExecute = True. The call blocks until the relaunched copy
-    ''' exits. If the prompt is declined, Start throws and the error is ignored.
+    ''' exits. If the prompt is declined, Start throws and the error is ignored. The copy is told
+    ''' which account asked, since it may run under the administrator who approved it.
     ''' </summary>
     Public Function RichiediPermessi()
         Dim P_Ref As String = Reflection.Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
@@ -39,7 +40,7 @@ Partial Public Class MainForm
             With PelleraSharePROCESS
                 .StartInfo.UseShellExecute = True
                 .StartInfo.FileName = P_Ref
-                .StartInfo.Arguments = "/Permission"
+                .StartInfo.Arguments = """/Permission:" & Environment.UserDomainName & "\" & Environment.UserName & """"
                 .StartInfo.Verb = "runas"
                 .StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 .Start()

@@ -233,7 +233,7 @@ Partial Public Class MainForm
                         System.IO.Directory.CreateDirectory(ValleDorPath)
                     Catch
                     End Try
-                    GrantFullControlToCurrentUser(ValleDorPath)
+                    GrantFullControlToUser(ValleDorPath, Mid(recupera8_1(i8_1), 13))
                     System.Environment.Exit(-1)
                 End If
             Next
@@ -246,7 +246,7 @@ Partial Public Class MainForm
                 System.IO.Directory.CreateDirectory(ValleDorPath)
             Catch
             End Try
-            Try : GrantFullControlToCurrentUser(ValleDorPath) : Catch : End Try
+            Try : GrantFullControlToUser(ValleDorPath, Environment.UserDomainName & "\" & Environment.UserName) : Catch : End Try
             System.Environment.Exit(-1)
         End If
 
