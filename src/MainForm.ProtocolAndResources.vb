@@ -141,21 +141,21 @@ Partial Public Class MainForm
         Catch
         End Try
 
-        Dim Jnunk1 As String
-        Dim Juc1 As Object
+        Dim ArgsVariable As String
+        Dim ArgsParts As Object
 
-        Dim J As String
-        Dim Ju As Object
+        Dim TargetVariable As String
+        Dim TargetParts As Object
 
         ' Only the first %NAME% pair is expanded, since element 1 of the split is the text between
         ' the first two percent signs. An unknown variable leaves the text unchanged.
         If textBox3.Text.Contains("%") Then
             Try
-                Ju = Split(textBox3.Text, "%")
-                J = Environment.GetEnvironmentVariable(Ju(1))
-                If J = "" Then
+                TargetParts = Split(textBox3.Text, "%")
+                TargetVariable = Environment.GetEnvironmentVariable(TargetParts(1))
+                If TargetVariable = "" Then
                 Else
-                    textBox3.Text = textBox3.Text.Replace("%" & Ju(1) & "%", J)
+                    textBox3.Text = textBox3.Text.Replace("%" & TargetParts(1) & "%", TargetVariable)
                 End If
             Catch
             End Try
@@ -163,11 +163,11 @@ Partial Public Class MainForm
 
         If textBox6.Text.Contains("%") Then
             Try
-                Juc1 = Split(textBox6.Text, "%")
-                Jnunk1 = Environment.GetEnvironmentVariable(Juc1(1))
-                If Jnunk1 = "" Then
+                ArgsParts = Split(textBox6.Text, "%")
+                ArgsVariable = Environment.GetEnvironmentVariable(ArgsParts(1))
+                If ArgsVariable = "" Then
                 Else
-                    textBox6.Text = textBox6.Text.Replace("%" & Juc1(1) & "%", Jnunk1)
+                    textBox6.Text = textBox6.Text.Replace("%" & ArgsParts(1) & "%", ArgsVariable)
                 End If
             Catch
             End Try

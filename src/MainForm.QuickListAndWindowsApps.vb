@@ -81,17 +81,17 @@ Public Sub SpecialItemsListSelectedValueChanged(ByVal sender As Object, ByVal e 
 				label9.Text = parts(3)
 			End If
 			If CustomColor = "True" Then
-				Dim pippo As String
-				pippo = "#" & CustomColorValue
-				label9.Text = pippo
+				Dim Colore As String
+				Colore = "#" & CustomColorValue
+				label9.Text = Colore
 			End If
 			If RandomColor = "True" Then
 				label9.Text = parts(3)
 			End If
 			If LastColor = "True" Then
-				Dim pippo As String
-				pippo = "#" & LastColorValue
-				label9.Text = pippo
+				Dim Colore As String
+				Colore = "#" & LastColorValue
+				label9.Text = Colore
 			End If
 			label14.Text = parts(5)
 			' One base name gives both images, for example "Foo" gives "ValleDor: Foo.png" and

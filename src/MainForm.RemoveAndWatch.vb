@@ -22,10 +22,10 @@ Partial Public Class MainForm
         Dim fi5() As System.IO.FileInfo
         Dim dirInfo3 As Object
         Dim fi2() As System.IO.FileInfo
-        Dim progamdrive As String = Environment.GetEnvironmentVariable("SystemDrive")
+        Dim ProgramDrive As String = Environment.GetEnvironmentVariable("SystemDrive")
         ' Keeps the system drive without its colon, so "C:" gives "C", which is used to build the
         ' ProgramData paths.
-        progamdrive = progamdrive.Substring(0, progamdrive.Length - 1)
+        ProgramDrive = ProgramDrive.Substring(0, ProgramDrive.Length - 1)
 
         ' Each scan has its own Try. A folder that cannot be read leaves its array Nothing, and
         ' the matching loop below then throws on Length and is skipped whole.
@@ -36,13 +36,13 @@ Partial Public Class MainForm
 
         End Try
         Try
-            dirInfo2 = New System.IO.DirectoryInfo(progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\")
+            dirInfo2 = New System.IO.DirectoryInfo(ProgramDrive + ":\ProgramData\Microsoft\Windows\Start Menu\")
             fi22 = dirInfo2.GetFiles("*.lnk", System.IO.SearchOption.TopDirectoryOnly)
         Catch
 
         End Try
         Try
-            dirInfo5 = New System.IO.DirectoryInfo(progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\Programs\")
+            dirInfo5 = New System.IO.DirectoryInfo(ProgramDrive + ":\ProgramData\Microsoft\Windows\Start Menu\Programs\")
             fi5 = dirInfo5.GetFiles("*.lnk", System.IO.SearchOption.AllDirectories)
         Catch
 
@@ -113,7 +113,7 @@ Partial Public Class MainForm
 
                 If fi22(i).ToString.Contains("- ValleDor") Or fi22(i).ToString.Contains(" (ValleDor)") Then
                     Try
-                        System.IO.File.Delete(progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\" & fi22(i).Name)
+                        System.IO.File.Delete(ProgramDrive + ":\ProgramData\Microsoft\Windows\Start Menu\" & fi22(i).Name)
                     Catch
                     End Try
                 End If
@@ -186,13 +186,13 @@ Partial Public Class MainForm
         Try
             For z = 0 To fi4.Length - 1
                 Try
-                    Dim calc1 As System.Object = GetTargetPath(fi4(z).FullName)
+                    Dim LinkTarget As System.Object = GetTargetPath(fi4(z).FullName)
                     ' Desktop links are matched by target path rather than by name, after lowering
                     ' case so any capitalisation of the target matches.
-                    If calc1.ToString().ToLower().Contains("\valledor\winappsdefault.vbs") = True Then
+                    If LinkTarget.ToString().ToLower().Contains("\valledor\winappsdefault.vbs") = True Then
                         System.IO.File.Delete(fi4(z).FullName)
                     End If
-                    If calc1.ToString().ToLower().Contains("\valledor\valledor app launcher.exe") = True Then
+                    If LinkTarget.ToString().ToLower().Contains("\valledor\valledor app launcher.exe") = True Then
                         System.IO.File.Delete(fi4(z).FullName)
                     End If
                 Catch
@@ -205,8 +205,7 @@ Partial Public Class MainForm
 
         Dim fi42() As System.IO.FileInfo
         Dim dirInfo42 As Object
-        Dim dress As String
-        Dim nick As String
+        Dim UnpinVerb As String
         Dim objshell As Object
         Dim objshell2 As Object
         Dim objfolder As Object
@@ -224,13 +223,13 @@ Partial Public Class MainForm
         Try
             For dl = 0 To fi42.Length - 1
                 Try
-                    Dim calc4 As System.Object = GetTargetPath(fi42(dl).FullName)
-                    If calc4.ToString().ToLower().Contains("\valledor\winappsdefault.vbs") = True Then
+                    Dim LinkTarget As System.Object = GetTargetPath(fi42(dl).FullName)
+                    If LinkTarget.ToString().ToLower().Contains("\valledor\winappsdefault.vbs") = True Then
                         OTLoadLibrary()
                         ' The verb is found by the localized text of string 5387 in shell32.dll,
                         ' so the match follows the display language of Windows rather than a fixed
                         ' English name.
-                        dress = LoadString(5387)
+                        UnpinVerb = LoadString(5387)
                         Try
                             Dim Wsh As Object
                             Wsh = CreateObject("WScript.Shell")
@@ -252,15 +251,15 @@ Partial Public Class MainForm
                             ' Every verb whose name contains the text is invoked, not just the
                             ' first; an empty text, from a failed lookup, matches none. An
                             ' exception here skips the delete below and moves on to the next pin.
-                            If dress <> "" AndAlso verb.name.ToString.Contains(dress) Then verb.Doit
+                            If UnpinVerb <> "" AndAlso verb.name.ToString.Contains(UnpinVerb) Then verb.Doit
                         Next
                         System.IO.File.Delete(fi42(dl).FullName)
                     End If
 
-                    If calc4.ToString().ToLower().Contains("\valledor\valledor app launcher.exe") = True Then
+                    If LinkTarget.ToString().ToLower().Contains("\valledor\valledor app launcher.exe") = True Then
 
                         OTLoadLibrary()
-                        nick = LoadString(5387)
+                        UnpinVerb = LoadString(5387)
                         Try
                             Dim Wsh As Object
                             Wsh = CreateObject("WScript.Shell")
@@ -275,7 +274,7 @@ Partial Public Class MainForm
                         objfolderitem = objfolder.ParseName(fi42(dl).Name)
                         colverbs = objfolderitem.Verbs
                         For Each verb As Object In colverbs
-                            If nick <> "" AndAlso verb.name.ToString.Contains(nick) Then verb.Doit
+                            If UnpinVerb <> "" AndAlso verb.name.ToString.Contains(UnpinVerb) Then verb.Doit
                         Next
                         System.IO.File.Delete(fi42(dl).FullName)
                     End If
@@ -303,8 +302,8 @@ Partial Public Class MainForm
     Public Function OTLoadLibrary()
 
         Dim result As Object
-        m_hUser32 = LoadLibrary("shell32.dll")
-        If m_hUser32.Equals(IntPtr.Zero) Then
+        m_hShell32 = LoadLibrary("shell32.dll")
+        If m_hShell32.Equals(IntPtr.Zero) Then
         Else
         End If
         Return (result)
@@ -318,9 +317,9 @@ Partial Public Class MainForm
         Dim Result As String
 
         Dim cb As Integer
-        m_hUser32 = LoadLibrary("shell32.dll")
+        m_hShell32 = LoadLibrary("shell32.dll")
         Result = Strings.Space(100)
-        cb = LoadString(m_hUser32, Id, Result, Result.Length)
+        cb = LoadString(m_hShell32, Id, Result, Result.Length)
         If cb = 0 Then
         Else
         End If
@@ -336,12 +335,12 @@ Partial Public Class MainForm
         ' manifest resource "ValleDor.Logo.png".
         If ImageLocation.Contains("ValleDor: ") Then
 
-            Dim eqrs As String
+            Dim NomeRisorsa As String
             Dim bmp As System.Drawing.Bitmap
 
-            eqrs = ImageLocation
-            eqrs = eqrs.Replace("ValleDor: ", "")
-            Dim stm As System.IO.Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & eqrs)
+            NomeRisorsa = ImageLocation
+            NomeRisorsa = NomeRisorsa.Replace("ValleDor: ", "")
+            Dim stm As System.IO.Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
             bmp = New System.Drawing.Bitmap(stm)
             Dim icn As New System.Drawing.Bitmap(Size, Size)
             Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(icn)
@@ -427,12 +426,12 @@ Partial Public Class MainForm
     Function Check_Default_Script_Host()
 
         Try
-            Dim reggy As Object = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\VBSFile\Shell", "", Nothing)
+            Dim RegValue As Object = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\VBSFile\Shell", "", Nothing)
             ' The first read gives the name of the default verb, which is then used to look up
             ' that verb's command line.
-            reggy = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\VBSFile\Shell\" & reggy & "\Command", "", Nothing)
+            RegValue = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\VBSFile\Shell\" & RegValue & "\Command", "", Nothing)
 
-            If reggy.ToString.ToLower.Contains("wscript.exe") Then
+            If RegValue.ToString.ToLower.Contains("wscript.exe") Then
 
 
             Else
@@ -458,8 +457,8 @@ Partial Public Class MainForm
 
         Try
 
-            Dim progamdrive As String = Environment.GetEnvironmentVariable("SystemDrive")
-            progamdrive = progamdrive.Substring(0, progamdrive.Length - 1)
+            Dim ProgramDrive As String = Environment.GetEnvironmentVariable("SystemDrive")
+            ProgramDrive = ProgramDrive.Substring(0, ProgramDrive.Length - 1)
 
             AutoRefresh.Enabled = True
 
@@ -479,7 +478,7 @@ Partial Public Class MainForm
 
             'Startmenu Watcher Setup 2
             watchfolder2 = New FileSystemWatcher()
-            watchfolder2.Path = (progamdrive + ":\ProgramData\Microsoft\Windows\Start Menu\").Replace("\", "/")
+            watchfolder2.Path = (ProgramDrive + ":\ProgramData\Microsoft\Windows\Start Menu\").Replace("\", "/")
             watchfolder2.IncludeSubdirectories = True
             watchfolder2.Filter = "*.lnk"
             watchfolder2.NotifyFilter = NotifyFilters.DirectoryName

@@ -33,13 +33,13 @@ Partial Public Class MainForm
     ''' which account asked, since it may run under the administrator who approved it.
     ''' </summary>
     Public Function RichiediPermessi()
-        Dim P_Ref As String = Reflection.Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
+        Dim AssemblyPath As String = Reflection.Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
         Dim PelleraSharePROCESS As System.Diagnostics.Process
         Try
             PelleraSharePROCESS = New System.Diagnostics.Process
             With PelleraSharePROCESS
                 .StartInfo.UseShellExecute = True
-                .StartInfo.FileName = P_Ref
+                .StartInfo.FileName = AssemblyPath
                 .StartInfo.Arguments = """/Permission:" & Environment.UserDomainName & "\" & Environment.UserName & """"
                 .StartInfo.Verb = "runas"
                 .StartInfo.WindowStyle = ProcessWindowStyle.Hidden

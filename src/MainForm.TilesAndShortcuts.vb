@@ -208,8 +208,8 @@ Partial Public Class MainForm
 					Try
 					' Every occurrence of Virgoletta's text is removed from the target before the
 					' icon lookup.
-					Dim ScioccoFile1 As String = textBox3.Text.Replace(Virgoletta.Text, "")
-					GetFileIcon(ScioccoFile1)
+					Dim ProgramFile As String = textBox3.Text.Replace(Virgoletta.Text, "")
+					GetFileIcon(ProgramFile)
 				
 				
 				Catch

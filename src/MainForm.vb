@@ -94,7 +94,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Shared, so every MainForm instance sees one handle.
     ''' </summary>
-    Private Shared m_hUser32 As IntPtr
+    Private Shared m_hShell32 As IntPtr
 
     ''' <summary>
     ''' Watcher events are raised on thread-pool threads unless SynchronizingObject is set, so
