@@ -274,7 +274,7 @@ Partial Public Class MainForm
                     Exit Do
                 End If
             Loop
-            EvnoZaID = CreateFolder.ToString("D8")
+            OblivionTeamID = CreateFolder.ToString("D8")
 
             ' TileFix is a dash-separated hex dump of the tile shortcut. It is customised purely
             ' by string replacement of fixed placeholder sequences, so each placeholder must occur
@@ -368,8 +368,8 @@ Partial Public Class MainForm
             ' the text. IDStandardHex gets the zero-interleaved form. For "00000003", each
             ' character maps to one byte in the first form and to that byte plus a 00 in the
             ' second.
-            Dim TeamIDHex = StringToHex(EvnoZaID).Replace("-", "-00-")
-            TileFix = TileFix.Replace(IDStandard, StringToHex(EvnoZaID))
+            Dim TeamIDHex = StringToHex(OblivionTeamID).Replace("-", "-00-")
+            TileFix = TileFix.Replace(IDStandard, StringToHex(OblivionTeamID))
             TileFix = TileFix.Replace(IDStandardHex, TeamIDHex)
             ' The zero-interleaved launcher path uses forward slashes. The plain form used for
             ' PosizioneStandard keeps the backslashes.
@@ -385,8 +385,8 @@ Partial Public Class MainForm
                 TileFix = TileFix.Replace(SizeTileHex, "13-00-00-00-" & TileSize & "-00-00-00-15")
             End If
 
-            IO.Directory.CreateDirectory(ValleDorPath & EvnoZaID)
-            IO.Directory.CreateDirectory(ValleDorPath & EvnoZaID & "\images")
+            IO.Directory.CreateDirectory(ValleDorPath & OblivionTeamID)
+            IO.Directory.CreateDirectory(ValleDorPath & OblivionTeamID & "\images")
 
             If OsVersion = "Windows 8" Then
                 Dim RisorseFile As String = "\resources.pri"
@@ -397,7 +397,7 @@ Partial Public Class MainForm
                 For i As Int32 = 0 To arrrecord.Length - 1
                     record(i) = Convert.ToByte(arrrecord(i), 16)
                 Next
-                ConvertBytesToImageFile(record, ValleDorPath & EvnoZaID & RisorseFile)
+                ConvertBytesToImageFile(record, ValleDorPath & OblivionTeamID & RisorseFile)
             End If
 
             Dim Launcher As String = LauncherResources.Text
@@ -460,7 +460,7 @@ Partial Public Class MainForm
 
             ' Encoding.Unicode writes UTF-16LE with a byte-order mark, which keeps non-ASCII paths
             ' in the script intact. Any existing Launcher.vbs is overwritten.
-            Dim writer8 As IO.StreamWriter = New IO.StreamWriter(ValleDorPath & EvnoZaID & "\Launcher.vbs", False, System.Text.Encoding.Unicode)
+            Dim writer8 As IO.StreamWriter = New IO.StreamWriter(ValleDorPath & OblivionTeamID & "\Launcher.vbs", False, System.Text.Encoding.Unicode)
             writer8.Write(Launcher)
             writer8.Close()
 
@@ -472,10 +472,10 @@ Partial Public Class MainForm
                 Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                 Dim TileContentImage = New Bitmap(_assemblyafile)
                 If OsVersion = "Windows 8" Then
-                    TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                    TileContentImage.Save((ValleDorPath & OblivionTeamID & "\images\00000000000000000000000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                 End If
                 If OsVersion = "Windows 8.1" Then
-                    TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                    TileContentImage.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000SquareTile.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                 End If
                 TileContentImage.Dispose()
                 _assemblyafile.Dispose()
@@ -502,16 +502,16 @@ Partial Public Class MainForm
                         ' thumbnail, and the aspect ratio is not kept. The thumbnail is built
                         ' either way.
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
-                            IO.File.Copy(textBox4.Text, ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png")
+                            IO.File.Copy(textBox4.Text, ValleDorPath & OblivionTeamID & "\images\00000000000000000000000000000000000.png")
                         Else
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\00000000000000000000000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                     End If
                     If OsVersion = "Windows 8.1" Then
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
-                            IO.File.Copy(textBox4.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png")
+                            IO.File.Copy(textBox4.Text, ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000SquareTile.png")
                         Else
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000SquareTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                     End If
                     imageFileThumb.Dispose()
@@ -531,17 +531,17 @@ Partial Public Class MainForm
                     Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                     Dim TileContentImage = New Bitmap(_assemblyafile)
                     If OsVersion = "Windows 8" Then
-                        TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
-                        TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                        TileContentImage.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                        TileContentImage.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                         Try
-                            CreateTileIcon(textBox5, EvnoZaID)
+                            CreateTileIcon(textBox5, OblivionTeamID)
                         Catch
                         End Try
                     End If
                     If OsVersion = "Windows 8.1" Then
-                        TileContentImage.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                        TileContentImage.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
                         Try
-                            CreateTileIcon(textBox5, EvnoZaID)
+                            CreateTileIcon(textBox5, OblivionTeamID)
                         Catch
                         End Try
                     End If
@@ -559,17 +559,17 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         MyOriginalImage.Dispose()
                         If OsVersion = "Windows 8" Then
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
-                                CreateTileIcon(textBox5, EvnoZaID)
+                                CreateTileIcon(textBox5, OblivionTeamID)
                             Catch
                             End Try
                         End If
                         If OsVersion = "Windows 8.1" Then
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
-                                CreateTileIcon(textBox5, EvnoZaID)
+                                CreateTileIcon(textBox5, OblivionTeamID)
                             Catch
                             End Try
                         End If
@@ -598,17 +598,17 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         TileContentImage.Dispose()
                         If OsVersion = "Windows 8" Then
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
-                                CreateTileIcon(textBox4, EvnoZaID)
+                                CreateTileIcon(textBox4, OblivionTeamID)
                             Catch
                             End Try
                         End If
                         If OsVersion = "Windows 8.1" Then
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
-                                CreateTileIcon(textBox4, EvnoZaID)
+                                CreateTileIcon(textBox4, OblivionTeamID)
                             Catch
                             End Try
                         End If
@@ -623,17 +623,17 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         MyOriginalImage.Dispose()
                         If OsVersion = "Windows 8" Then
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
-                                CreateTileIcon(textBox4, EvnoZaID)
+                                CreateTileIcon(textBox4, OblivionTeamID)
                             Catch
                             End Try
                         End If
                         If OsVersion = "Windows 8.1" Then
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000SmallTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             Try
-                                CreateTileIcon(textBox4, EvnoZaID)
+                                CreateTileIcon(textBox4, OblivionTeamID)
                             Catch
                             End Try
                         End If
@@ -665,9 +665,9 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         MyOriginalImage.Dispose()
                         If myFileSize < 204800 Then
-                            IO.File.Copy(textBox7.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png")
+                            IO.File.Copy(textBox7.Text, ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000TinyTile.png")
                         Else
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                         imageFileThumb.Dispose()
                     Catch
@@ -690,7 +690,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(TileContentImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, TileContentImage.Width, TileContentImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             TileContentImage.Dispose()
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         Else
                             Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
@@ -701,7 +701,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(MyOriginalImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, MyOriginalImage.Width, MyOriginalImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             MyOriginalImage.Dispose()
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000TinyTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         End If
 
@@ -731,9 +731,9 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         MyOriginalImage.Dispose()
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
-                            IO.File.Copy(textBox8.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png")
+                            IO.File.Copy(textBox8.Text, ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000WideTile.png")
                         Else
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                         imageFileThumb.Dispose()
                     Catch
@@ -759,7 +759,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(TileContentImage, New Rectangle(64, 0, 120, 120), New Rectangle(0, 0, TileContentImage.Width, TileContentImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             TileContentImage.Dispose()
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         Else
                             Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
@@ -771,7 +771,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(MyOriginalImage, New Rectangle(64, 0, 120, 120), New Rectangle(0, 0, MyOriginalImage.Width, MyOriginalImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             MyOriginalImage.Dispose()
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000WideTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         End If
 
@@ -801,9 +801,9 @@ Partial Public Class MainForm
                         imageGraphicThumb.Dispose()
                         MyOriginalImage.Dispose()
                         If myFileSize < 204800 Then 'Controllo KB < 200 (200x1024=204800)
-                            IO.File.Copy(textBox9.Text, ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png")
+                            IO.File.Copy(textBox9.Text, ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000LargeTile.png")
                         Else
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                         End If
                         imageFileThumb.Dispose()
                     Catch
@@ -827,7 +827,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(TileContentImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, TileContentImage.Width, TileContentImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             TileContentImage.Dispose()
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         Else
                             Dim MyOriginalImage = New Bitmap(textBox4.Text.Replace("\", "/"))
@@ -839,7 +839,7 @@ Partial Public Class MainForm
                             imageGraphicThumb.DrawImage(MyOriginalImage, New Rectangle(0, 0, newWidth, newHeight), New Rectangle(0, 0, MyOriginalImage.Width, MyOriginalImage.Height), GraphicsUnit.Pixel)
                             imageGraphicThumb.Dispose()
                             MyOriginalImage.Dispose()
-                            imageFileThumb.Save((ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
+                            imageFileThumb.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000LargeTile.png").Replace("\", "/"), system.drawing.imaging.imageformat.png)
                             imageFileThumb.Dispose()
                         End If
 
@@ -997,10 +997,10 @@ Partial Public Class MainForm
                 ' folder.
                 Try
                     If OsVersion = "Windows 8" Then
-                        textBox4.Text = ValleDorPath & EvnoZaID & "\images\00000000000000000000000000000000000.png"
+                        textBox4.Text = ValleDorPath & OblivionTeamID & "\images\00000000000000000000000000000000000.png"
                     End If
                     If OsVersion = "Windows 8.1" Then
-                        textBox4.Text = ValleDorPath & EvnoZaID & "\images\EvnoZa0000000000000000000SquareTile.png"
+                        textBox4.Text = ValleDorPath & OblivionTeamID & "\images\EvnoZa0000000000000000000SquareTile.png"
                     End If
                 Catch
                 End Try

@@ -4,11 +4,6 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The folder number of the tile that Button1Click is writing, as eight digits.
-    ''' </summary>
-    Public EvnoZaID As String
-
-    ''' <summary>
     ''' The menu that PelleraCM shows: the tile sizes or the backup tasks.
     ''' </summary>
     Public PelleraMenu As ContextMenuStrip

@@ -31,6 +31,9 @@ Partial Public Class MainForm
     Private ColoreTileHex As String
     Private ColoreTileTextHex As String
     Public SizeTileHex As String
+    ''' <summary>
+    ''' The folder number of the tile that Button1Click is writing, as eight digits.
+    ''' </summary>
     Public OblivionTeamID As String
     Public ValleDorPath As String
     Public PelleraStartMenu As String
