@@ -392,7 +392,7 @@ Partial Public Class MainForm
                 Dim RisorseFile As String = "\resources.pri"
                 ' textBox1 holds the Windows 8 resources.pri bytes as dash-separated hex, and it
                 ' is parsed the same way as the template.
-                Dim arrrecord As [String]() = textBox1.Text.Split("-")
+                Dim arrrecord As String() = textBox1.Text.Split("-")
                 Dim record As Byte() = New Byte(arrrecord.Length - 1) {}
                 For i As Int32 = 0 To arrrecord.Length - 1
                     record(i) = Convert.ToByte(arrrecord(i), 16)
@@ -469,7 +469,7 @@ Partial Public Class MainForm
             If textBox4.Text.Contains("ValleDor: ") Then
                 Dim NomeRisorsa = textBox4.Text
                 NomeRisorsa = NomeRisorsa.Replace("ValleDor: ", "")
-                Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
+                Dim _assemblyafile = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                 Dim TileContentImage = New Bitmap(_assemblyafile)
                 If OsVersion = "Windows 8" Then
                     TileContentImage.Save((ValleDorPath & OblivionTeamID & "\images\00000000000000000000000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
@@ -528,7 +528,7 @@ Partial Public Class MainForm
                 If textBox5.Text.Contains("ValleDor: ") Then
                     Dim NomeRisorsa = textBox5.Text
                     NomeRisorsa = NomeRisorsa.Replace("ValleDor: ", "")
-                    Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
+                    Dim _assemblyafile = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                     Dim TileContentImage = New Bitmap(_assemblyafile)
                     If OsVersion = "Windows 8" Then
                         TileContentImage.Save((ValleDorPath & OblivionTeamID & "\images\EvnoZa00000000000000000.png").Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
@@ -588,7 +588,7 @@ Partial Public Class MainForm
                     If textBox4.Text.Contains("ValleDor: ") Then
                         Dim NomeRisorsa = textBox4.Text
                         NomeRisorsa = NomeRisorsa.Replace("ValleDor: ", "")
-                        Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
+                        Dim _assemblyafile = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                         Dim TileContentImage = New Bitmap(_assemblyafile)
                         Dim newHeight As Int32 = 30
                         Dim newWidth = 30
@@ -681,7 +681,7 @@ Partial Public Class MainForm
                         If textBox4.Text.Contains("ValleDor: ") Then
                             Dim NomeRisorsa = textBox4.Text
                             NomeRisorsa = NomeRisorsa.Replace("ValleDor: ", "")
-                            Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
+                            Dim _assemblyafile = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                             Dim TileContentImage = New Bitmap(_assemblyafile)
                             Dim newHeight As Int32 = 57
                             Dim newWidth = 57
@@ -746,7 +746,7 @@ Partial Public Class MainForm
                         If textBox4.Text.Contains("ValleDor: ") Then
                             Dim NomeRisorsa = textBox4.Text
                             NomeRisorsa = NomeRisorsa.Replace("ValleDor: ", "")
-                            Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
+                            Dim _assemblyafile = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                             Dim TileContentImage = New Bitmap(_assemblyafile)
                             Dim newHeight As Int32 = 120
                             Dim newWidth = 248
@@ -817,7 +817,7 @@ Partial Public Class MainForm
                         If textBox4.Text.Contains("ValleDor: ") Then
                             Dim NomeRisorsa = textBox4.Text
                             NomeRisorsa = NomeRisorsa.Replace("ValleDor: ", "")
-                            Dim _assemblyafile = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
+                            Dim _assemblyafile = Me.GetType().Assembly.GetManifestResourceStream("ValleDor." & NomeRisorsa)
                             Dim TileContentImage = New Bitmap(_assemblyafile)
                             Dim newHeight As Int32 = 248
                             Dim newWidth = 248
@@ -854,7 +854,7 @@ Partial Public Class MainForm
             ' "XX-XX-XX" shape: two hex digits per field, separated by single dashes. An empty
             ' field, a stray space or a non-hex character makes Convert.ToByte throw at this
             ' point, after the tile folder, launcher and images have already been written.
-            Dim arrrecord2 As [String]() = TileFix.Split("-")
+            Dim arrrecord2 As String() = TileFix.Split("-")
             Dim record2 As Byte() = New Byte(arrrecord2.Length - 1) {}
             For i As Int32 = 0 To arrrecord2.Length - 1
                 record2(i) = Convert.ToByte(arrrecord2(i), 16)

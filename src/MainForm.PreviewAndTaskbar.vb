@@ -26,7 +26,6 @@ Public Sub CreateTaskBarAppClick(sender As Object, e As EventArgs)
 			Dim Shortcut as Object
 			WshShell = createobject("wscript.shell")
 			dim DesktopDir as object = WshShell.SpecialFolders("Desktop")
-			Dim Test As String = System.IO.Path.GetTempPath()
 			Shortcut = WshShell.CreateShortcut(System.IO.Path.GetTempPath() & "\" & ShortcutTitle & " (ValleDor).lnk")
 			
 			If TempSplit(2).contains(":") Then

@@ -19,10 +19,6 @@ Partial Public Class MainForm
             Else : BrowserPredefinito = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\Shell\Associations\UrlAssociations\http\UserChoice", "ProgId", Nothing)
             End If
 
-            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Classes\" & BrowserPredefinito, "AppUserModelId", Nothing) Is Nothing Then
-            Else
-            End If
-
             My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\" & BrowserPredefinito).Close()
             ' Each machine-wide write has its own Try, so a denied write there does not stop the
             ' current-user and class-root writes that follow.
@@ -197,12 +193,6 @@ Partial Public Class MainForm
             Try
                 checkBox3.Checked = False
                 checkBox4.Checked = False
-            Catch
-            End Try
-        End If
-
-        If textBox3.Text.ToLower.Contains("valledor app launcher.exe") Then
-            Try
             Catch
             End Try
         End If

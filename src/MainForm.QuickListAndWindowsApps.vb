@@ -163,10 +163,10 @@ End Sub
 ''' This returns the text between the first pair of double quotes. A value with no quote, including
 ''' the "Not Found" default, makes Tokens(1) throw.
 ''' </summary>
-Public Function defaultbrowser() As [String]
-	Dim BrowserPath As [String]
+Public Function defaultbrowser() As String
+	Dim BrowserPath As String
 	BrowserPath = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\HTTP\shell\open\command", "", "Not Found")
-	Dim Tokens() As [String] = Nothing
+	Dim Tokens() As String = Nothing
 	Tokens = Split(BrowserPath, """")
 	BrowserPath = Tokens(1)
 	Return BrowserPath

@@ -299,15 +299,10 @@ Partial Public Class MainForm
 
     End Sub
 
-    Public Function OTLoadLibrary()
+    Public Sub OTLoadLibrary()
 
-        Dim result As Object
         m_hShell32 = LoadLibrary("shell32.dll")
-        If m_hShell32.Equals(IntPtr.Zero) Then
-        Else
-        End If
-        Return (result)
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Reads a shell32.dll string resource into a 100-character buffer and keeps only the cb
@@ -320,9 +315,6 @@ Partial Public Class MainForm
         m_hShell32 = LoadLibrary("shell32.dll")
         Result = Strings.Space(100)
         cb = LoadString(m_hShell32, Id, Result, Result.Length)
-        If cb = 0 Then
-        Else
-        End If
         Return Strings.Left(Result, cb)
     End Function
 

@@ -9,7 +9,7 @@ Partial Public Class MainForm
         ' The resource name is the root namespace plus the file name. GDI+ needs the stream to
         ' stay open for the life of a Bitmap built from it, so it must not be disposed while the
         ' image is shown. Each event decodes a new Bitmap.
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
         pic = New Bitmap(resourceStream)
         TinyTileImageBrowse.BackgroundImage = pic
     End Sub
@@ -17,7 +17,7 @@ Partial Public Class MainForm
     Public Sub TinyTileImageBrowseMouseLeave(sender As Object, e As System.EventArgs)
 
         Dim pic As Bitmap
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseNormale.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseNormale.png")
         pic = New Bitmap(resourceStream)
         TinyTileImageBrowse.BackgroundImage = pic
     End Sub
@@ -53,7 +53,7 @@ Partial Public Class MainForm
     Public Sub WideTileImageBrowseMouseEnter(sender As Object, e As System.EventArgs)
 
         Dim pic As Bitmap
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
         pic = New Bitmap(resourceStream)
         WideTileImageBrowse.BackgroundImage = pic
     End Sub
@@ -61,7 +61,7 @@ Partial Public Class MainForm
     Public Sub WideTileImageBrowseMouseHover(sender As Object, e As System.EventArgs)
 
         Dim pic As Bitmap
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
         pic = New Bitmap(resourceStream)
         WideTileImageBrowse.BackgroundImage = pic
     End Sub
@@ -69,7 +69,7 @@ Partial Public Class MainForm
     Public Sub WideTileImageBrowseMouseLeave(sender As Object, e As System.EventArgs)
 
         Dim pic As Bitmap
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseNormale.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseNormale.png")
         pic = New Bitmap(resourceStream)
         WideTileImageBrowse.BackgroundImage = pic
     End Sub
@@ -100,7 +100,7 @@ Partial Public Class MainForm
     Public Sub LargeTileImageBrowseMouseEnter(sender As Object, e As System.EventArgs)
 
         Dim pic As Bitmap
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
         pic = New Bitmap(resourceStream)
         LargeTileImageBrowse.BackgroundImage = pic
     End Sub
@@ -108,7 +108,7 @@ Partial Public Class MainForm
     Public Sub LargeTileImageBrowseMouseHover(sender As Object, e As System.EventArgs)
 
         Dim pic As Bitmap
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseHover.png")
         pic = New Bitmap(resourceStream)
         LargeTileImageBrowse.BackgroundImage = pic
     End Sub
@@ -116,7 +116,7 @@ Partial Public Class MainForm
     Public Sub LargeTileImageBrowseMouseLeave(sender As Object, e As System.EventArgs)
 
         Dim pic As Bitmap
-        Dim resourceStream As Stream = Me.[GetType]().Assembly.GetManifestResourceStream("ValleDor.BrowseNormale.png")
+        Dim resourceStream As Stream = Me.GetType().Assembly.GetManifestResourceStream("ValleDor.BrowseNormale.png")
         pic = New Bitmap(resourceStream)
         LargeTileImageBrowse.BackgroundImage = pic
     End Sub

@@ -72,7 +72,7 @@ Partial Public Class MainForm
     ''' </summary>
     Public Shared Function [In](ByVal input As String, ByVal ParamArray words() As String) As Boolean
         Try
-            Dim s As String = [String].Join("|", words)
+            Dim s As String = String.Join("|", words)
             Return Regex.IsMatch(input, s)
         Catch
         End Try

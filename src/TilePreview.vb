@@ -94,7 +94,7 @@ Public Function TileUpdatePreview() As Object
             If (mainform.textBox4.Text.Contains("ValleDor: ")) Then
                 Dim NewString As String = mainform.textBox4.Text
                 NewString = NewString.Replace("ValleDor: ", "")
-                Dim _assembly1 As Assembly = mainform.[GetType]().Assembly
+                Dim _assembly1 As Assembly = mainform.GetType().Assembly
                 Dim _imageStream1 As Stream = _assembly1.GetManifestResourceStream("ValleDor." + NewString)
                 Dim myImage1 As New Bitmap(_imageStream1)
 
@@ -184,7 +184,7 @@ Public Function TileUpdatePreview() As Object
             If (mainform.textBox5.Text.Contains("ValleDor: ")) Then
                 Dim NewString As String = mainform.textBox5.Text
                 NewString = NewString.Replace("ValleDor: ", "")
-                Dim _assembly1 As Assembly = mainform.[GetType]().Assembly
+                Dim _assembly1 As Assembly = mainform.GetType().Assembly
                 Dim _imageStream1 As Stream = _assembly1.GetManifestResourceStream("ValleDor." + NewString)
                 Dim myImage1 As New Bitmap(_imageStream1)
 
@@ -365,7 +365,7 @@ Public Function TileUpdatePreview() As Object
             If (mainform.textBox4.Text.Contains("ValleDor: ")) Then
                 Dim NewString As String = mainform.textBox4.Text
                 NewString = NewString.Replace("ValleDor: ", "")
-                Dim _assembly1 As Assembly = mainform.[GetType]().Assembly
+                Dim _assembly1 As Assembly = mainform.GetType().Assembly
                 Dim _imageStream1 As Stream = _assembly1.GetManifestResourceStream("ValleDor." + NewString)
                 Dim myImage1 As New Bitmap(_imageStream1)
 
