@@ -310,7 +310,7 @@ Partial Public Class BackUpDialog
     End Sub
     
     ''' <summary>
-    ''' "removecomplete" is left in place by RemoveTIles, so after removal the button exits the
+    ''' "removecomplete" is left in place by RemoveTiles, so after removal the button exits the
     ''' whole application instead of returning to MainForm.
     ''' </summary>
     Sub Button1Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -346,7 +346,7 @@ Partial Public Class BackUpDialog
                     If Advanced_Export() = False then ExportTiles()
                 End If
          End If
-			If MainForm.BackupFunc = "Remove" Then RemoveTIles
+			If MainForm.BackupFunc = "Remove" Then RemoveTiles
         If MainForm.BackupFunc = "Fix W8 Small Tile" Then FixW8SmallTile()
 	End If
 	End Sub
@@ -517,7 +517,7 @@ Partial Public Class BackUpDialog
                                    Dim Percorso As String = Path.Combine(FolderDir, "Tile Images", Leggi(Tag))
                                    Return If(Leggi(Tag) <> "" AndAlso File.Exists(Percorso), Percorso, "")
                                End Function
-                MainForm.NuovaTIleClean()
+                MainForm.NuovaTileClean()
                 MainForm.textBox2.Text = Leggi("Tile Name")
                 MainForm.textBox3.Text = Leggi("Program Path")
                 MainForm.textBox6.Text = Leggi("Program Arguments")
@@ -549,13 +549,13 @@ Partial Public Class BackUpDialog
         MainForm.UserTileFolder = Cartella
         MainForm.panel1.Visible = True
         MainForm.ManageTileList()
-        MainForm.NuovaTIleClean()
+        MainForm.NuovaTileClean()
         label7.Text = "Your tiles have been imported"
         button1.Text = "Done"
         button1.Enabled = True
     End Function
 
-    Function RemoveTIles
+    Function RemoveTiles
         Try
             ' Three steps: worker started, worker finished, done.
             progressBar1.Maximum = 3
@@ -749,7 +749,7 @@ Partial Public Class BackUpDialog
 
 		MainForm.panel1.Visible = True		
         MainForm.ManageTileList()
-        MainForm.NuovaTIleClean()
+        MainForm.NuovaTileClean()
         Application.DoEvents()
         Try
 					MainForm.watchfolder.EnableRaisingEvents=True

@@ -973,7 +973,7 @@ Partial Public Class MainForm
                 Panel1.Visible = True
                 ManageTileList()
                 PelleraToast("The Tile has been created")
-                NuovaTIleClean()
+                NuovaTileClean()
                 Application.DoEvents()
                 Try
                     watchfolder.EnableRaisingEvents = True
@@ -1005,7 +1005,7 @@ Partial Public Class MainForm
                 Catch
                 End Try
                 PelleraToast("The Tile has been saved")
-                NuovaTIleClean()
+                NuovaTileClean()
                 Application.DoEvents()
                 Try
                     watchfolder.EnableRaisingEvents = True
@@ -1026,7 +1026,7 @@ Partial Public Class MainForm
                 Panel1.Visible = True
                 ManageTileList()
                 PelleraToast("The Shortcut has been converted")
-                NuovaTIleClean()
+                NuovaTileClean()
                 Application.DoEvents()
                 Try
                     watchfolder.EnableRaisingEvents = True
@@ -1055,7 +1055,7 @@ Partial Public Class MainForm
                 Panel1.Visible = True
                 ManageTileList()
                 PelleraToast("The Shortcut has been converted")
-                NuovaTIleClean()
+                NuovaTileClean()
                 Application.DoEvents()
                 Try
                     watchfolder.EnableRaisingEvents = True

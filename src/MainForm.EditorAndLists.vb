@@ -447,7 +447,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Empties the editor for a new tile, with the tile colour of the chosen colour mode.
     ''' </summary>
-    Public Sub NuovaTIleClean()
+    Public Sub NuovaTileClean()
         For Each Casella As TextBox In {textBox2, textBox3, textBox4, textBox5, textBox6, textBox7, textBox8, textBox9}
             Casella.Text = ""
         Next
@@ -473,7 +473,7 @@ Partial Public Class MainForm
     Sub BottoneNuovoClick(ByVal sender As Object, ByVal e As EventArgs)
         Clear_SearchInfos()
         TileList.ClearSelected()
-        NuovaTIleClean()
+        NuovaTileClean()
     End Sub
 
     Sub BottoneRefreshClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -481,7 +481,7 @@ Partial Public Class MainForm
         panel1.Visible = True
         Application.DoEvents()
         ManageTileList()
-        NuovaTIleClean()
+        NuovaTileClean()
     End Sub
 
     ''' <summary>

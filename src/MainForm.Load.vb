@@ -435,7 +435,7 @@ Partial Public Class MainForm
     Sub AfterLoadTick(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.Opacity >= 0.9 Then
             ManageTileList()
-            AutoRefresManager()
+            AutoRefreshManager()
             AfterLoad.Enabled = False
             If TileListTemp.Items.Count > 0 Then
                 For x8_1 As Integer = 0 To TileListTemp.Items.Count - 1

@@ -219,7 +219,7 @@ End Sub
 Public Sub WindowsAppListSelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 	If WindowsAppList.SelectedItem <> "" Then
 		Try
-			NuovaTIleClean()
+			NuovaTileClean()
 			checkBox2.Checked = False
 			checkBox1.Checked = False
 			checkBox3.Checked = False

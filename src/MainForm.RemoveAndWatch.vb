@@ -445,7 +445,7 @@ Partial Public Class MainForm
     ''' no events for a path written with backslashes. It returns False if any setup step throws, while the timer
     ''' and any watcher already enabled keep running.
     ''' </summary>
-    Public Function AutoRefresManager() As Boolean
+    Public Function AutoRefreshManager() As Boolean
 
         Try
 

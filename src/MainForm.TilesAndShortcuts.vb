@@ -27,7 +27,7 @@ Partial Public Class MainForm
 			If TileList.SelectedItems.Count > 1 Then
 				
 				Try
-					NuovaTIleClean
+					NuovaTileClean
 				Catch
 				End Try
 				
@@ -392,7 +392,7 @@ Partial Public Class MainForm
 						Wait_Cache
 						Application.DoEvents
 						ManageTileList
-						NuovaTIleClean
+						NuovaTileClean
 						Application.DoEvents
 					
 						Try
