@@ -275,7 +275,7 @@ Partial Public Class BackUpDialog
         If MainForm.BackupFunc = "Remove" Then
             label1.Text = "Remove tiles"
             label7.Text = "Please Wait..."
-            If MainForm.PelleraMSG("Are you sure you want to delete ValleDor files?" & Chr(13) & Chr(10) & "Note: This function will delete tiles (made with ValleDor) of all accounts on this computer", "YesNo") Then
+            If MainForm.PelleraMSG("Are you sure you want to delete ValleDor files?" & vbCrLf & "Note: This function will delete tiles (made with ValleDor) of all accounts on this computer", "YesNo") Then
                Fade.Enabled = True
             Else
                 MainForm.Opacity = 0.91
@@ -291,7 +291,7 @@ Partial Public Class BackUpDialog
         If MainForm.BackupFunc = "Fix W8 Small Tile" Then
             label1.Text = "Fix - Small Tile issue"
             label7.Text = "Please Wait..."
-            If MainForm.PelleraMSG("It appears that one or more of your tiles need to be fixed." & Chr(13) & Chr(10) & "Do you want ValleDor to fix your tiles now?" & Chr(13) & Chr(10) & "IMPORTANT: Make sure you have a backup of your tiles before proceeding.", "YesNo") Then
+            If MainForm.PelleraMSG("It appears that one or more of your tiles need to be fixed." & vbCrLf & "Do you want ValleDor to fix your tiles now?" & vbCrLf & "IMPORTANT: Make sure you have a backup of your tiles before proceeding.", "YesNo") Then
                 Try
                     PelleraBottom.Opacity = 0
                 Catch
@@ -401,13 +401,13 @@ Partial Public Class BackUpDialog
 			If check(0).contains(" (All Users)") then check = "Yes" else check = "No"
 			
 			
-			stringa_1 ="<ValleDor>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Tile Name>" & path3(0) & "</Tile Name>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Show Tile Name>" & path3(6) & "</Show Tile Name>" & Chr(13) & Chr(10) 
-            stringa_1 = stringa_1 & "     <Program Path>" & path3(1) & "</Program Path>" & Chr(13) & Chr(10) 
-            stringa_1 = stringa_1 & "     <Program Arguments>" & path3(2) & "</Program Arguments>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Tile Square Image>" & path3(0) & "-ValleDor-" & path3(3) & ".png" & "</Tile Square Image>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Tile Small Image>" & path3(0) & "-ValleDor-Small-" & path3(3) & ".png" & "</Tile Small Image>" & Chr(13) & Chr(10) 
+			stringa_1 ="<ValleDor>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Tile Name>" & path3(0) & "</Tile Name>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Show Tile Name>" & path3(6) & "</Show Tile Name>" & vbCrLf 
+            stringa_1 = stringa_1 & "     <Program Path>" & path3(1) & "</Program Path>" & vbCrLf 
+            stringa_1 = stringa_1 & "     <Program Arguments>" & path3(2) & "</Program Arguments>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Tile Square Image>" & path3(0) & "-ValleDor-" & path3(3) & ".png" & "</Tile Square Image>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Tile Small Image>" & path3(0) & "-ValleDor-Small-" & path3(3) & ".png" & "</Tile Small Image>" & vbCrLf 
 				' The Tiny, Wide and Large tags are written only when their image copy succeeds,
 				' so the XML names only those of the three that were copied. The Square and Small
 				' tags are always written.
@@ -416,31 +416,31 @@ Partial Public Class BackUpDialog
 						' windows 8 tiny image
                         data = MainForm.ValleDorPath & path3(3) & "\images\" & "EvnoZa0000000000000000000TinyTile.png"
                         System.IO.File.Copy(data,FolderDir & "Tile Images\" & path3(0) & "-ValleDor-Tiny-" & path3(3) & ".png", True)
-						stringa_1 = stringa_1 & "     <Tile Tiny Image>" & path3(0) & "-ValleDor-Tiny-" & path3(3) & ".png" & "</Tile Tiny Image>" & Chr(13) & Chr(10) 
+						stringa_1 = stringa_1 & "     <Tile Tiny Image>" & path3(0) & "-ValleDor-Tiny-" & path3(3) & ".png" & "</Tile Tiny Image>" & vbCrLf 
                     Catch
                     End Try
 					Try
 						' windows 8 Wide image
                         data = MainForm.ValleDorPath & path3(3) & "\images\" & "EvnoZa0000000000000000000WideTile.png"
                         System.IO.File.Copy(data,FolderDir & "Tile Images\" & path3(0) & "-ValleDor-Wide-" & path3(3) & ".png", True)
-						stringa_1 = stringa_1 & "     <Tile Wide Image>" & path3(0) & "-ValleDor-Wide-" & path3(3) & ".png" & "</Tile Wide Image>" & Chr(13) & Chr(10)
+						stringa_1 = stringa_1 & "     <Tile Wide Image>" & path3(0) & "-ValleDor-Wide-" & path3(3) & ".png" & "</Tile Wide Image>" & vbCrLf
                     Catch
                     End Try
 					Try
 						' windows 8 Large image
                         data = MainForm.ValleDorPath & path3(3) & "\images\" & "EvnoZa0000000000000000000LargeTile.png"
                         System.IO.File.Copy(data,FolderDir & "Tile Images\" & path3(0) & "-ValleDor-Large-" & path3(3) & ".png", True)
-						stringa_1 = stringa_1 & "     <Tile Large Image>" & path3(0) & "-ValleDor-Large-" & path3(3) & ".png" & "</Tile Large Image>" & Chr(13) & Chr(10)
+						stringa_1 = stringa_1 & "     <Tile Large Image>" & path3(0) & "-ValleDor-Large-" & path3(3) & ".png" & "</Tile Large Image>" & vbCrLf
                     Catch
                     End Try
 				End If
-            stringa_1 = stringa_1 & "     <Tile Color>" & path3(4) & "</Tile Color>" & Chr(13) & Chr(10) 
-            stringa_1 = stringa_1 & "     <Tile Text Color>" & path3(10) & "</Tile Text Color>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Run as administrator>" & path3(5) & "</Run as administrator>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Single Instance>" & path3(7) & "</Single Instance>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Back to Start>" & path3(11) & "</Back to Start>" & Chr(13) & Chr(10) 
-			stringa_1 = stringa_1 & "     <Hide program>" & path3(12) & "</Hide program>" & Chr(13) & Chr(10) 
-            stringa_1 = stringa_1 & "     <All Users>" & check & "</All Users>" & Chr(13) & Chr(10) 
+            stringa_1 = stringa_1 & "     <Tile Color>" & path3(4) & "</Tile Color>" & vbCrLf 
+            stringa_1 = stringa_1 & "     <Tile Text Color>" & path3(10) & "</Tile Text Color>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Run as administrator>" & path3(5) & "</Run as administrator>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Single Instance>" & path3(7) & "</Single Instance>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Back to Start>" & path3(11) & "</Back to Start>" & vbCrLf 
+			stringa_1 = stringa_1 & "     <Hide program>" & path3(12) & "</Hide program>" & vbCrLf 
+            stringa_1 = stringa_1 & "     <All Users>" & check & "</All Users>" & vbCrLf 
 			
 			stringa_1 = stringa_1 & "</ValleDor>"
 				Try
@@ -853,18 +853,18 @@ Partial Public Class BackUpDialog
 				    If check(0).contains(" (All Users)") then check = "Yes" else check = "No"
 
 				
-				    Dim stringa_1 ="<ValleDor>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Tile Name>" & path3(0) & "</Tile Name>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Show Tile Name>" & path3(6) & "</Show Tile Name>" & Chr(13) & Chr(10) 
-                    stringa_1 = stringa_1 & "     <Program Path>" & path3(1) & "</Program Path>" & Chr(13) & Chr(10) 
-                    stringa_1 = stringa_1 & "     <Program Arguments>" & path3(2) & "</Program Arguments>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Tile Square Image>" & path3(0) & "-ValleDor-" & path3(3) & ".png" & "</Tile Square Image>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Tile Small Image>" & path3(0) & "-ValleDor-Small-" & path3(3) & ".png" & "</Tile Small Image>" & Chr(13) & Chr(10) 
+				    Dim stringa_1 ="<ValleDor>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Tile Name>" & path3(0) & "</Tile Name>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Show Tile Name>" & path3(6) & "</Show Tile Name>" & vbCrLf 
+                    stringa_1 = stringa_1 & "     <Program Path>" & path3(1) & "</Program Path>" & vbCrLf 
+                    stringa_1 = stringa_1 & "     <Program Arguments>" & path3(2) & "</Program Arguments>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Tile Square Image>" & path3(0) & "-ValleDor-" & path3(3) & ".png" & "</Tile Square Image>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Tile Small Image>" & path3(0) & "-ValleDor-Small-" & path3(3) & ".png" & "</Tile Small Image>" & vbCrLf 
 						Try
 							' windows 8 tiny image
 							data = MainForm.ValleDorPath & path3(3) & "\images\" & "EvnoZa0000000000000000000TinyTile.png"
                             System.IO.File.Copy(data, FolderDir & "Tile Images\" & path3(0) & "-ValleDor-Tiny-" & path3(3) & ".png", True)
-							stringa_1 = stringa_1 & "     <Tile Tiny Image>" & path3(0) & "-ValleDor-Tiny-" & path3(3) & ".png" & "</Tile Tiny Image>" & Chr(13) & Chr(10) 
+							stringa_1 = stringa_1 & "     <Tile Tiny Image>" & path3(0) & "-ValleDor-Tiny-" & path3(3) & ".png" & "</Tile Tiny Image>" & vbCrLf 
 						Catch
 						End Try
 						
@@ -872,7 +872,7 @@ Partial Public Class BackUpDialog
 							' windows 8 Wide image
                             data = MainForm.ValleDorPath & path3(3) & "\images\" & "EvnoZa0000000000000000000WideTile.png"
                             System.IO.File.Copy(data, FolderDir & "Tile Images\" & path3(0) & "-ValleDor-Wide-" & path3(3) & ".png", True)
-							stringa_1 = stringa_1 & "     <Tile Wide Image>" & path3(0) & "-ValleDor-Wide-" & path3(3) & ".png" & "</Tile Wide Image>" & Chr(13) & Chr(10)
+							stringa_1 = stringa_1 & "     <Tile Wide Image>" & path3(0) & "-ValleDor-Wide-" & path3(3) & ".png" & "</Tile Wide Image>" & vbCrLf
 
                         Catch
                         End Try
@@ -880,17 +880,17 @@ Partial Public Class BackUpDialog
                             ' windows 8 Large image
                             data = MainForm.ValleDorPath & path3(3) & "\images\" & "EvnoZa0000000000000000000LargeTile.png"
                             System.IO.File.Copy(data, FolderDir & "Tile Images\" & path3(0) & "-ValleDor-Large-" & path3(3) & ".png", True)
-                            stringa_1 = stringa_1 & "     <Tile Large Image>" & path3(0) & "-ValleDor-Large-" & path3(3) & ".png" & "</Tile Large Image>" & Chr(13) & Chr(10)
+                            stringa_1 = stringa_1 & "     <Tile Large Image>" & path3(0) & "-ValleDor-Large-" & path3(3) & ".png" & "</Tile Large Image>" & vbCrLf
                         Catch
                         End Try
-                    stringa_1 = stringa_1 & "     <Tile Color>" & path3(4) & "</Tile Color>" & Chr(13) & Chr(10) 
-                    stringa_1 = stringa_1 & "     <Tile Text Color>" & path3(10) & "</Tile Text Color>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Run as administrator>" & path3(5) & "</Run as administrator>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Single Instance>" & path3(7) & "</Single Instance>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Back to Start>" & path3(11) & "</Back to Start>" & Chr(13) & Chr(10) 
-				    stringa_1 = stringa_1 & "     <Hide program>" & path3(12) & "</Hide program>" & Chr(13) & Chr(10) 
-                    stringa_1 = stringa_1 & "     <All Users>" & check & "</All Users>" & Chr(13) & Chr(10)
-            stringa_1 = stringa_1 & "     <Pinned Size>" & TileSize & "</Pinned Size>" & Chr(13) & Chr(10)
+                    stringa_1 = stringa_1 & "     <Tile Color>" & path3(4) & "</Tile Color>" & vbCrLf 
+                    stringa_1 = stringa_1 & "     <Tile Text Color>" & path3(10) & "</Tile Text Color>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Run as administrator>" & path3(5) & "</Run as administrator>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Single Instance>" & path3(7) & "</Single Instance>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Back to Start>" & path3(11) & "</Back to Start>" & vbCrLf 
+				    stringa_1 = stringa_1 & "     <Hide program>" & path3(12) & "</Hide program>" & vbCrLf 
+                    stringa_1 = stringa_1 & "     <All Users>" & check & "</All Users>" & vbCrLf
+            stringa_1 = stringa_1 & "     <Pinned Size>" & TileSize & "</Pinned Size>" & vbCrLf
 					
 			    stringa_1 = stringa_1 & "</ValleDor>"
 						Try

@@ -35,7 +35,7 @@ Partial Public Class MainForm
                 If CommandLineArgs(0).ToLower = "-export" Then
                     BackupFunc = "CMDExport"
                     BackupFolder = CommandLineArgs(1)
-                    BackupFolder = BackupFolder.Replace(Chr(34), "")
+                    BackupFolder = BackupFolder.Replace(ControlChars.Quote, "")
                     BackUpDialog.ShowDialog(Me)
                     _isCommandLine = "close"
                     Exit Function
@@ -43,7 +43,7 @@ Partial Public Class MainForm
                 If CommandLineArgs(0).ToLower = "-import" Then
                     BackupFunc = "CMDImport"
                     BackupFolder = CommandLineArgs(1)
-                    BackupFolder = BackupFolder.Replace(Chr(34), "")
+                    BackupFolder = BackupFolder.Replace(ControlChars.Quote, "")
                     BackUpDialog.ShowDialog(Me)
                     _isCommandLine = "import"
                     Exit Function

@@ -37,8 +37,8 @@ Partial Public Class MainForm
                 pr = pr(0)
                 ' Once the string is cut, a leading quote has lost its partner, so the closing
                 ' quote is restored after ".exe".
-                If pr.ToString.Contains(Chr(34)) Then
-                    pr &= ".exe" & Chr(34)
+                If pr.ToString.Contains(ControlChars.Quote) Then
+                    pr &= ".exe" & ControlChars.Quote
                 Else
                     pr &= ".exe"
                 End If
@@ -48,8 +48,8 @@ Partial Public Class MainForm
 
             Try : My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\open\command\").Close() : Catch : End Try
             Try : My.Computer.Registry.CurrentUser.CreateSubKey("Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\opennewwindow\command\").Close() : Catch : End Try
-            Try : My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\open\command\", "", pr.ToString.Replace("" & Chr(34) & "%1" & Chr(34) & "", "")) : Catch : End Try
-            Try : My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\opennewwindow\command\", "", pr.ToString.Replace("" & Chr(34) & "%1" & Chr(34) & "", "")) : Catch : End Try
+            Try : My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\open\command\", "", pr.ToString.Replace("""%1""", "")) : Catch : End Try
+            Try : My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Classes\Microsoft.InternetExplorer.Default\.exe\shell\opennewwindow\command\", "", pr.ToString.Replace("""%1""", "")) : Catch : End Try
         Catch
         End Try
     End Sub

@@ -145,8 +145,8 @@ Public Sub DonateButtonClick(ByVal sender As Object, ByVal e As System.EventArgs
 		BrowserExe = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\" & Browser & "\shell\open\command\", "", Nothing)
 		BrowserExe = Split(BrowserExe.ToString.ToLower, ".exe")
 		BrowserExe = BrowserExe(0)
-		If BrowserExe.ToString.Contains(Chr(34)) Then
-			BrowserExe = BrowserExe & ".exe" & Chr(34)
+		If BrowserExe.ToString.Contains(ControlChars.Quote) Then
+			BrowserExe = BrowserExe & ".exe" & ControlChars.Quote
 		Else
 			BrowserExe = BrowserExe & ".exe"
 		End If
