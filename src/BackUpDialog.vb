@@ -665,14 +665,14 @@ Partial Public Class BackUpDialog
                         ' last, so "41-42" becomes "41-00-42". This matches the placeholder, which
                         ' also ends without one.
                         nome = StringToHex(nome).Replace("-", "-00-")
-                        TileFix = TileFix.Replace("61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61", nome)
+                        TileFix = TileFix.Replace(MainForm.NomeStandardv2, nome)
 
                     Else
                         ' Differs from the branch above only by one extra byte swap in the
                         ' template.
                         nome = StringToHex(nome).Replace("-", "-00-")
                         TileFix = TileFix.Replace("00-00-0E-00-00-00-00-13-00-00-00-E3-00-00-00-CD", "00-00-0E-00-00-00-00-13-00-00-00-42-00-00-00-CD")
-                        TileFix = TileFix.Replace("61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61-00-61", nome)
+                        TileFix = TileFix.Replace(MainForm.NomeStandardv2, nome)
                     End If
 
                     Dim splittare = path5(4)
@@ -687,7 +687,7 @@ Partial Public Class BackUpDialog
                     row1 = "00-00-00-" & row1
 
                     ' Change background color of the tile
-                    TileFix = TileFix.Replace("00-00-00-02-1C-5C", row1)
+                    TileFix = TileFix.Replace(MainForm.ColoreTileHex, row1)
 
                     ' Field 10, the text color, follows the same format.
                     Dim splittare2 = path5(10)
@@ -698,20 +698,20 @@ Partial Public Class BackUpDialog
                     ' Change foreground text color
                     row2 = colore2.Substring(0, 2) & "-" & colore2.Substring(2, 2) & "-" & colore2.Substring(4, 2)
                     row2 = "00-00-00-" & row2
-                    TileFix = TileFix.Replace("00-00-00-FF-FF-FF", row2)
+                    TileFix = TileFix.Replace(MainForm.ColoreTileTextHex, row2)
 
 
                     ' The tile id from field 3 is inserted twice: once as plain bytes and once
                     ' with zero bytes interleaved.
                     Dim TeamIDHex As String = StringToHex(path5(3)).Replace("-", "-00-")
-                    TileFix = TileFix.Replace("30-30-30-30-30-30-30-31", StringToHex(path5(3)))
-                    TileFix = TileFix.Replace("30-00-30-00-30-00-30-00-30-00-30-00-30-00-31", TeamIDHex)
+                    TileFix = TileFix.Replace(MainForm.IDStandard, StringToHex(path5(3)))
+                    TileFix = TileFix.Replace(MainForm.IDStandardHex, TeamIDHex)
     
                     ' The install path is inserted as plain bytes with backslashes, and in the
                     ' interleaved form with forward slashes.
                     Dim LauncherPositionHex As String = StringToHex(MainForm.ValleDorPath.Replace("\", "/")).Replace("-", "-00-")
-					TileFix = TileFix.Replace("43-3A-5C-50-72-6F-67-72-61-6D-20-46-69-6C-65-73-5C-4F-62-6C-79-54-69-6C-65-5C", StringToHex(MainForm.ValleDorPath))
-					TileFix = TileFix.Replace("43-00-3A-00-2F-00-50-00-72-00-6F-00-67-00-72-00-61-00-6D-00-20-00-46-00-69-00-6C-00-65-00-73-00-2F-00-4F-00-62-00-6C-00-79-00-54-00-69-00-6C-00-65-00-2F", LauncherPositionHex)
+					TileFix = TileFix.Replace(MainForm.PosizioneStandard, StringToHex(MainForm.ValleDorPath))
+					TileFix = TileFix.Replace(MainForm.PosizioneStandardHex, LauncherPositionHex)
                     ' Every dash-separated token must be valid hex. StringToHex gives one digit
                     ' for bytes below 0x10, which still parses.
                     Dim temp() As String = TileFix.Split("-") ' effettua lo split dell' HEX string

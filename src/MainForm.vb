@@ -26,10 +26,10 @@ Partial Public Class MainForm
     Public NomeStandardv2 As String
     Public IDStandard As String
     Public IDStandardHex As String
-    Private PosizioneStandard As String
-    Private PosizioneStandardHex As String
-    Private ColoreTileHex As String
-    Private ColoreTileTextHex As String
+    Public PosizioneStandard As String
+    Public PosizioneStandardHex As String
+    Public ColoreTileHex As String
+    Public ColoreTileTextHex As String
     Public SizeTileHex As String
     ''' <summary>
     ''' The folder number of the tile that Button1Click is writing, as eight digits.
