@@ -150,11 +150,11 @@ Partial Public Class MainForm
 
     Public Function GetArchitecture()
         Try
-            Dim OSArhc As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Hardware\Description\System\CentralProcessor", "Identifier", Nothing)
+            Dim OSArch As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Hardware\Description\System\CentralProcessor", "Identifier", Nothing)
             ' In VB, Nothing = "" is True, so a missing Identifier on the parent key falls back to
             ' processor 0.
-            If OSArhc = "" Then OSArhc = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Hardware\Description\System\CentralProcessor\0", "Identifier", Nothing)
-            Return OSArhc
+            If OSArch = "" Then OSArch = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Hardware\Description\System\CentralProcessor\0", "Identifier", Nothing)
+            Return OSArch
         Catch
         End Try
     End Function

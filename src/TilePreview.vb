@@ -35,9 +35,9 @@ Public Sub ScalePic(pBox As PictureBox, imgTarget As Image)
     ' Only the wide preview copies source pixels, alpha included, without blending and with
     ' default interpolation. All other boxes blend and use bicubic scaling.
     If pBox.Name = "WideTile_Preview" Then
-        grDest.CompositingMode() = Drawing2D.CompositingMode.SourceCopy
+        grDest.CompositingMode = Drawing2D.CompositingMode.SourceCopy
     Else
-        grDest.InterpolationMode() = Drawing2D.InterpolationMode.HighQualityBicubic
+        grDest.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
     End If
 
     grDest.DrawImage(imgTarget, CInt(fX), CInt(fY), CInt(fWidth), CInt(fScale))
